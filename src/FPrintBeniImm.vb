@@ -68,7 +68,7 @@ ERR_FPrintBeniImm_Load:
     '*------------------------------------------------
     '*	Name:	GetHtmlFile()
     '*------------------------------------------------
-    Private Function GetHtmlFile(ByVal lngPtId As Long) As String
+    Friend Function GetHtmlFile(ByVal lngPtId As Long) As String
         ' The year, the notes and the table are all looked up by m_curr_pt.
         Dim strHtml As String
         Dim strNoteAmm As String

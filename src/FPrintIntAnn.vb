@@ -69,7 +69,7 @@ ERR_FPrintIntAnn_Load:
     '*------------------------------------------------
     '*	Name:	GetHtmlFile()
     '*------------------------------------------------
-    Private Function GetHtmlFile(ByVal lngPtId As Long) As String
+    Friend Function GetHtmlFile(ByVal lngPtId As Long) As String
         ' The year, the notes and the table are all looked up by m_curr_pt.
         Dim strHtml As String
         Dim strNoteAmm As String

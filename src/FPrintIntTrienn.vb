@@ -39,7 +39,7 @@ err_adapter:
     End Sub
 
 
-    Private Function GetHtmlFile(ByVal lngPtId As Long) As String
+    Friend Function GetHtmlFile(ByVal lngPtId As Long) As String
         On Error GoTo err_adapter
         Dim dstAmm As DataSet
         Dim id_anno As Long

@@ -28,7 +28,7 @@ errh:
         ShowErr(Err.Number, "FRepIntTrienn.CrystalReportViewer1_Load", Err.Description)
     End Sub
 
-    Private Function GetHtmlFile(ByVal lngPtId As Long) As String
+    Friend Function GetHtmlFile(ByVal lngPtId As Long) As String
         On Error GoTo errh
         Dim dtr As DataSet
         Dim dtr_descr As DataSet

@@ -49,7 +49,7 @@ Err_:
 		pctImg.Width = 624
 		pctImg.Left = 16
 		pctImg.Top = 16
-		pctImg.Image = Image.FromFile(Application.StartupPath & "\" & IMG_NAME)
+		pctImg.Image = Image.FromFile(System.IO.Path.Combine(Application.StartupPath, IMG_NAME))
 
 		Me.Controls.Add(pctImg)
 

@@ -20,6 +20,12 @@ Module MLabels
 			"di trasferimento beni immobili associate oltre all'eventuale scheda 3 " & _
 			"associata se l'intervento corrente appartiene all'elenco annuale. Proseguire?"
 
+	Public Const ALERT_DEL_PT As String = _
+			"Attenzione: eliminando la programmazione triennale non sarà più possibile " & _
+			"recuperarne i dati, e con essa verranno eliminati il quadro delle risorse, gli " & _
+			"interventi triennali, le schede dell'elenco annuale, le schede di trasferimento " & _
+			"beni immobili e le note. Proseguire?"
+
 	'WARNING
 	Public Const WARNING_DEL_INT_ANN As String = _
 			"Attenzione: è stato modificato l'anno di riferimento dell'intervento. " & _
