@@ -73,17 +73,30 @@ Namespace Global.System.Data.OleDb
             End Set
         End Property
 
-        ''' <summary>
-        ''' As in OleDb, parameters bind to the ? markers by position, whatever their names.
-        ''' </summary>
-        Public ReadOnly Property Parameters() As SqliteParameterCollection
+        Public ReadOnly Property Parameters() As OleDbParameterCollection
             Get
-                Return Command.Parameters
+                Return New OleDbParameterCollection(Command.Parameters)
             End Get
         End Property
 
         Public Function ExecuteNonQuery() As Integer
             Return Command.ExecuteNonQuery()
+        End Function
+    End Class
+
+    Public Class OleDbParameterCollection
+        Private ReadOnly m_objParameters As SqliteParameterCollection
+
+        Friend Sub New(ByVal objParameters As SqliteParameterCollection)
+            m_objParameters = objParameters
+        End Sub
+
+        ''' <summary>
+        ''' OleDb binds parameters to the ? markers by position, whatever their names; SQLite binds a
+        ''' named one by its name (and fails on a repeated one), so the name is left out.
+        ''' </summary>
+        Public Function AddWithValue(ByVal strParameterName As String, ByVal objValue As Object) As SqliteParameter
+            Return m_objParameters.AddWithValue(Nothing, objValue)
         End Function
     End Class
 

@@ -1,0 +1,20 @@
+Public Class StartTests
+
+    ''' <summary>
+    ''' FMain_Load's path: the database opens, the separators are set, and a programme created for
+    ''' an administration is then offered by the chooser.
+    ''' </summary>
+    <Fact>
+    Public Sub ANewProgrammeIsListedForItsAdministration()
+        Dim objDatalayer As CDatalayer = TestDatabase.Open()
+        Dim lngPtId As Long = TestDatabase.CreatePT(objDatalayer, 2024)
+        Dim dsPT As DataSet = objDatalayer.GetListPT(m_curr_amm)
+
+        Assert.Equal(",", m_sys_separator)
+        Assert.Equal(".", m_db_separator)
+        Assert.Equal(1, dsPT.Tables(0).Rows.Count)
+        Assert.Equal("2024", dsPT.Tables(0).Rows(0)("anno_elenco_annuale"))
+        Assert.Equal(lngPtId, CLng(dsPT.Tables(0).Rows(0)("pt_id")))
+    End Sub
+
+End Class

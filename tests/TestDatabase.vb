@@ -1,0 +1,64 @@
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' Each test starts on a new support.dll, made from support.sql beside the runner (its
+''' Application.StartupPath) and opened as FMain_Load opens it.
+''' </summary>
+Module TestDatabase
+
+    Function Open() As CDatalayer
+        Dim strFolder As String = System.Windows.Forms.Application.StartupPath
+        Dim strDb As String = Path.Combine(strFolder, "support.dll")
+        Dim objSqlite As New Process()
+        Dim objDatalayer As New CDatalayer
+
+        File.Delete(strDb)
+        objSqlite.StartInfo = New ProcessStartInfo("sqlite3", """" & strDb & """")
+        objSqlite.StartInfo.UseShellExecute = False
+        objSqlite.StartInfo.RedirectStandardInput = True
+        objSqlite.Start()
+        objSqlite.StandardInput.Write(File.ReadAllText(Path.Combine(strFolder, "support.sql")))
+        objSqlite.StandardInput.Close()
+        objSqlite.WaitForExit()
+
+        Assert.Equal(0L, objDatalayer.InitCnn())
+        SetSetupValue()
+        Return objDatalayer
+    End Function
+
+    ''' <summary>
+    ''' An administration and a programme starting in lngAnno, made current as FOpenPT does.
+    ''' </summary>
+    Function CreatePT(ByVal objDatalayer As CDatalayer, ByVal lngAnno As Long) As Long
+        Dim lngPtId As Long
+
+        objDatalayer.InsModAmministrazione(0, "80012345678", 7, "Comune di Prova", "Mario", "Rossi")
+        m_curr_amm = objDatalayer.GetIDAmmByCodFisc("80012345678", 7)
+        Assert.Equal(0L, objDatalayer.CreatePT(lngAnno, m_curr_amm, lngPtId))
+        m_curr_pt = lngPtId
+        Return lngPtId
+    End Function
+
+    ''' <summary>
+    ''' A work of the programme, as Scheda 2 saves it; returns its n_progressivo.
+    ''' </summary>
+    Function AddIntTrienn(ByVal objDatalayer As CDatalayer, ByVal strAnno As String, ByVal strDesc As String, _
+                          ByVal decCosto1 As Decimal, Optional ByVal strHasIntAnn As String = "N") As Long
+        Dim lngNProg As Long = objDatalayer.GetMaxProgressivo(m_curr_pt) + 1
+
+        Assert.Equal(0L, objDatalayer.InsModIntTrienn(m_curr_pt, 0, "C" & lngNProg, strAnno, "012058091", strDesc, 1, 1, "N", _
+                                                      decCosto1, 0D, 0D, "Y", 0, 0D, strHasIntAnn))
+        Return lngNProg
+    End Function
+
+    Function AddIntAnn(ByVal objDatalayer As CDatalayer, ByVal lngNProg As Long) As Long
+        Dim lngRproc As Long
+
+        If objDatalayer.GetListRproc().Tables(0).Rows.Count = 0 Then
+            objDatalayer.InsModRproc(0, "RSSMRA70A01H501U", "Mario", "Rossi")
+        End If
+        lngRproc = CLng(objDatalayer.GetListRproc().Tables(0).Rows(0)("id_rproc"))
+        Return objDatalayer.InsModIntAnn(m_curr_pt, lngNProg, "Y", "Y", 2, 1, 1, "1", "2024", "4", "2025", lngRproc)
+    End Function
+
+End Module
