@@ -318,6 +318,8 @@ Err_:
 
         frmSplash = New FSplash
         frmSplash.Show()
+        ' Lets the splash map and paint before the wait below blocks the UI thread.
+        Application.DoEvents()
 
         'attende 3 secondi e poi procede
         sleep(SPLASH_SLEEP_TIME)
