@@ -1,8 +1,13 @@
 Public Class DelPTTests
 
+    ''' <summary>
+    ''' Only the current programme goes: the administration's other programme keeps its works.
+    ''' </summary>
     <Fact>
     Public Sub DeletingTheCurrentProgrammeRemovesAllItsData()
         Dim objDatalayer As CDatalayer = TestDatabase.Open()
+        Dim lngOtherPtId As Long = TestDatabase.CreatePT(objDatalayer, 2023)
+        TestDatabase.AddIntTrienn(objDatalayer, "2023", "Piazza", 10D)
         Dim lngPtId As Long = TestDatabase.CreatePT(objDatalayer, 2024)
         Dim lngNQuadro, lngNIntTrienn, lngNIntAnn, lngNBeniImm As Long
         Dim lngNProg As Long
@@ -23,7 +28,8 @@ Public Class DelPTTests
         Assert.Equal(0L, m_curr_pt)
         Assert.Equal(0L, objDatalayer.GetNumElements(lngPtId, lngNQuadro, lngNIntTrienn, lngNIntAnn, lngNBeniImm))
         Assert.Equal({0L, 0L, 0L, 0L}, {lngNQuadro, lngNIntTrienn, lngNIntAnn, lngNBeniImm})
-        Assert.Equal(0, objDatalayer.GetListPT(m_curr_amm).Tables(0).Rows.Count)
+        Assert.Equal(1, objDatalayer.GetListPT(m_curr_amm).Tables(0).Rows.Count)
+        Assert.Equal("Piazza", objDatalayer.GetListIntTrienn(lngOtherPtId).Tables(0).Rows(0)("descrizione_interv"))
     End Sub
 
 End Class

@@ -32,7 +32,9 @@ Module TestDatabase
     Function CreatePT(ByVal objDatalayer As CDatalayer, ByVal lngAnno As Long) As Long
         Dim lngPtId As Long
 
-        objDatalayer.InsModAmministrazione(0, "80012345678", 7, "Comune di Prova", "Mario", "Rossi")
+        If objDatalayer.GetIDAmmByCodFisc("80012345678", 7) = 0 Then
+            objDatalayer.InsModAmministrazione(0, "80012345678", 7, "Comune di Prova", "Mario", "Rossi")
+        End If
         m_curr_amm = objDatalayer.GetIDAmmByCodFisc("80012345678", 7)
         Assert.Equal(0L, objDatalayer.CreatePT(lngAnno, m_curr_amm, lngPtId))
         m_curr_pt = lngPtId
