@@ -235,7 +235,7 @@ Partial Public Class FListIntAnn
         '
         Me.txtCodFisc.Location = New System.Drawing.Point(79, 65)
         Me.txtCodFisc.Name = "txtCodFisc"
-        Me.txtCodFisc.Size = New System.Drawing.Size(139, 13)
+        Me.txtCodFisc.Size = New System.Drawing.Size(139, 17)
         Me.txtCodFisc.TabIndex = 3
         '
         'Label7

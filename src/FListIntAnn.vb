@@ -123,7 +123,7 @@ L0:
         Me.finalita.DataSource = rec1.Tables(0)
         Me.finalita.DisplayMember = "nome_finalita"
         Me.finalita.ValueMember = "id_finalita"
-        Me.finalita.SelectedValue = 0
+        Me.finalita.SelectedValue = 0L
         rec1 = Nothing
 
         ' Index 0 is the placeholder and indexes 1 to 3 hold the integers saved as priority.
@@ -138,7 +138,7 @@ L0:
         Me.stati_prog.DataSource = rec2.Tables(0)
         Me.stati_prog.DisplayMember = "nome_stato_prog"
         Me.stati_prog.ValueMember = "id_stato_prog"
-        Me.stati_prog.SelectedValue = 0
+        Me.stati_prog.SelectedValue = 0L
         rec2 = Nothing
 
         ' The quarter labels themselves are what gets saved and what FillForm matches against.
@@ -342,7 +342,7 @@ L0:
         txtCodFisc.Text = ""
         lblImporto.Text = ""
 
-        finalita.SelectedValue = 0
+        finalita.SelectedValue = 0L
 
         ' Both conformity fields default to SI. A record with null conformity is therefore saved
         ' as "Y" unless the user changes it.
@@ -350,7 +350,7 @@ L0:
         radio_amb_si.Checked = True
         priorita.SelectedIndex = 0
 
-        stati_prog.SelectedValue = 0
+        stati_prog.SelectedValue = 0L
 
         anno_inizio.Text = ""
         trim_inizio.SelectedIndex = 0

@@ -145,7 +145,7 @@ errHandler:
         categoria.DataSource = RsTemp.Tables(0)
         categoria.DisplayMember = "descr_cat_interv"
         categoria.ValueMember = "id_cat_interv"
-        categoria.SelectedValue = 0
+        categoria.SelectedValue = 0L
         RsTemp = Nothing
 
         'Annualità
@@ -166,7 +166,7 @@ errHandler:
         tipologia_cap_priv.DataSource = RsTemp2.Tables(0)
         tipologia_cap_priv.DisplayMember = "nome_tipo_apporto"
         tipologia_cap_priv.ValueMember = "id_tipo_apporto"
-        tipologia_cap_priv.SelectedValue = 0
+        tipologia_cap_priv.SelectedValue = 0L
         RsTemp2 = Nothing
 
         m_CDatalayer = Nothing
@@ -486,7 +486,7 @@ errHandler:
         descrizione.Text = ""
         cod_interv_amm.Text = ""
         tipologia.SelectedValue = "00"
-        categoria.SelectedValue = 0
+        categoria.SelectedValue = 0L
 
         'Azzera cessione
         radio_imm_si.Checked = False
@@ -507,7 +507,7 @@ errHandler:
 
         'Azzera cap priv
         imp_cap_priv.Text = ""
-        tipologia_cap_priv.SelectedValue = 0
+        tipologia_cap_priv.SelectedValue = 0L
 
         Exit Sub
 errHandler:

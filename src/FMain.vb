@@ -244,7 +244,7 @@ ErrorHandler:
         ShowErr(Err().Number, "FMain.uscita_Click", Err().Description)
     End Sub
 
-    Private Sub FMain_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.GotFocus
+    Private Sub FMain_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.GotFocus, MyBase.Activated, MyBase.EnabledChanged
         On Error GoTo ErrorHandler
 
         ' This replaces the shared m_CDatalayer field on every focus event. Every exit path that

@@ -26,9 +26,9 @@ Public Class FSelCodIstat
         SaveSetting(Application.ProductName, "Settings", "LAST_REG_SELECTED", regioni.SelectedValue)
         SaveSetting(Application.ProductName, "Settings", "LAST_PROV_SELECTED", province.SelectedValue)
         SaveSetting(Application.ProductName, "Settings", "LAST_COM_SELECTED", comuni.SelectedValue)
-        ' Hide rather than Close, so the caller can still read the choice through GetCodIstat;
-        ' cancelling clears it first.
-        Me.Hide()
+        ' Close ends the modal dialog; a form shown with ShowDialog is not disposed by Close, so the
+        ' caller can still read the choice through GetCodIstat. Cancelling clears it first.
+        Me.Close()
 
         Exit Sub
 ErrorHandler:

@@ -44,7 +44,7 @@ ERR_FSetupAmm_Load:
         sl_codfisc.DisplayMember = "denominazione"
         sl_codfisc.ValueMember = "aa_id"
 
-        sl_codfisc.SelectedValue = 0
+        sl_codfisc.SelectedValue = 0L
 
         my_ds = Nothing
         m_CDatalayer = Nothing
@@ -133,7 +133,7 @@ ERR_can_sel:
         txtDenominazione.Text = ""
         txtNome.Text = ""
         txtCognome.Text = ""
-        sl_codfisc.SelectedValue = 0
+        sl_codfisc.SelectedValue = 0L
 
         Exit Sub
 ERR_new:
