@@ -108,7 +108,7 @@ ErrorHandler:
     ''' Builds the full export as a string: header, notes, resource overview, then each intervento
     ''' with its annual row and properties. It returns an empty string on any error.
     ''' </summary>
-    Private Function ExportPT(ByVal lngPtID As Long, ByVal strCodFisc As String, ByVal lngIdEnte As Long) As String
+    Friend Function ExportPT(ByVal lngPtID As Long, ByVal strCodFisc As String, ByVal lngIdEnte As Long) As String
         On Error GoTo ErrorHandler
         ' The encoding in this declaration must match the writer's encoding in btnExport_Click.
         Dim str As String = "<?xml version=""1.0"" encoding=""iso-8859-1"" ?><pt>"

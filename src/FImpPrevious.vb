@@ -141,7 +141,7 @@ LOCAL_ERR:
 
     End Sub
 
-    Private Function ImportPrevious(ByVal lngCurrPtID As Long, _
+    Friend Function ImportPrevious(ByVal lngCurrPtID As Long, _
                                     ByVal lngPrevPtID As Long, _
                                     ByVal lngCurrYear As Long) As Long
 

@@ -33,11 +33,7 @@ Public Class Import107Tests
         Dim objDatalayer As CDatalayer = TestDatabase.Open()
         Dim lngPtId As Long = TestDatabase.CreatePT(objDatalayer, 2024)
 
-        Using frmImport As New FImport_1_0_7(XML_107)
-            frmImport.Show()
-            frmImport.Focus()
-            System.Windows.Forms.Application.DoEvents()
-        End Using
+        TestDatabase.ImportOnFocus(New FImport_1_0_7(XML_107))
 
         Dim dtTrienn As DataTable = objDatalayer.GetListIntTrienn(lngPtId).Tables(0)
         Assert.Equal(2, dtTrienn.Rows.Count)

@@ -17,4 +17,15 @@ Public Class StartTests
         Assert.Equal(lngPtId, CLng(dsPT.Tables(0).Rows(0)("pt_id")))
     End Sub
 
+    <Fact>
+    Public Sub TheActivatedMainWindowNamesTheProgrammeAndItsAdministration()
+        TestDatabase.CreatePT(TestDatabase.Open(), 2024)
+
+        Using frmMain As New FMain
+            GetType(System.Windows.Forms.Form).GetMethod("OnActivated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance) _
+                .Invoke(frmMain, New Object() {EventArgs.Empty})
+            Assert.EndsWith(" - Programmazione triennale attiva: 2024/2026 - Amministrazione: Comune di Prova", frmMain.Text)
+        End Using
+    End Sub
+
 End Class

@@ -45,11 +45,12 @@ Module TestDatabase
     ''' A work of the programme, as Scheda 2 saves it; returns its n_progressivo.
     ''' </summary>
     Function AddIntTrienn(ByVal objDatalayer As CDatalayer, ByVal strAnno As String, ByVal strDesc As String, _
-                          ByVal decCosto1 As Decimal, Optional ByVal strHasIntAnn As String = "N") As Long
+                          ByVal decCosto1 As Decimal, Optional ByVal strHasIntAnn As String = "N", _
+                          Optional ByVal decCapPriv As Decimal = 0D) As Long
         Dim lngNProg As Long = objDatalayer.GetMaxProgressivo(m_curr_pt) + 1
 
         Assert.Equal(0L, objDatalayer.InsModIntTrienn(m_curr_pt, 0, "C" & lngNProg, strAnno, "012058091", strDesc, 1, 1, "N", _
-                                                      decCosto1, 0D, 0D, "Y", 0, 0D, strHasIntAnn))
+                                                      decCosto1, 0D, 0D, "Y", If(decCapPriv > 0D, 1, 0), decCapPriv, strHasIntAnn))
         Return lngNProg
     End Function
 
@@ -62,5 +63,27 @@ Module TestDatabase
         lngRproc = CLng(objDatalayer.GetListRproc().Tables(0).Rows(0)("id_rproc"))
         Return objDatalayer.InsModIntAnn(m_curr_pt, lngNProg, "Y", "Y", 2, 1, 1, "1", "2024", "4", "2025", lngRproc)
     End Function
+
+    ''' <summary>
+    ''' Scheda 1's amounts of one source (vincolato, capitali_privati, trasf_immob...): the three
+    ''' years, then the total.
+    ''' </summary>
+    Function QuadroAmounts(ByVal objDatalayer As CDatalayer, ByVal lngPtId As Long, ByVal strSource As String) As Decimal()
+        Dim objRow As DataRow = objDatalayer.GetQuadroRisorse(lngPtId).Tables(0).Rows(0)
+
+        Return {CDec(objRow("imp_" & strSource & "_1")), CDec(objRow("imp_" & strSource & "_2")), _
+                CDec(objRow("imp_" & strSource & "_3")), CDec(objRow("imp_" & strSource & "_totale"))}
+    End Function
+
+    ''' <summary>
+    ''' An import form, shown as FImport shows it: it imports once it has focus, then closes.
+    ''' </summary>
+    Sub ImportOnFocus(ByVal frmImport As System.Windows.Forms.Form)
+        Using frmImport
+            frmImport.Show()
+            frmImport.Focus()
+            System.Windows.Forms.Application.DoEvents()
+        End Using
+    End Sub
 
 End Module

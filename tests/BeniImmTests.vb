@@ -1,0 +1,28 @@
+''' <summary>
+''' Scheda 2b (FListBeniImm): Salva and Elimina of a property, with Scheda 1's transfers.
+''' </summary>
+Public Class BeniImmTests
+
+    <Fact>
+    Public Sub PropertiesFeedScheda1ByYearAndLeaveItWhenDeleted()
+        Dim objDatalayer As CDatalayer = TestDatabase.Open()
+        Dim lngPtId As Long = TestDatabase.CreatePT(objDatalayer, 2024)
+        Dim lngNProg1 As Long = TestDatabase.AddIntTrienn(objDatalayer, "2024", "Strada", 100D)
+        Dim lngNProg2 As Long = TestDatabase.AddIntTrienn(objDatalayer, "2025", "Scuola", 200D)
+
+        Assert.Equal(0L, objDatalayer.InsModBeneImm(lngPtId, lngNProg1, 0, "Magazzino", "Y", "N", 50D, "2024"))
+        Assert.Equal(0L, objDatalayer.AdjournQR_TrasfImmob(lngPtId))
+        Assert.Equal(0L, objDatalayer.InsModBeneImm(lngPtId, lngNProg2, 0, "Ex scuola", "N", "Y", 70.5D, "2025"))
+        Assert.Equal(0L, objDatalayer.AdjournQR_TrasfImmob(lngPtId))
+        Assert.Equal({50D, 70.5D, 0D, 120.5D}, TestDatabase.QuadroAmounts(objDatalayer, lngPtId, "trasf_immob"))
+
+        Dim dtBeni As DataTable = objDatalayer.GetListBeniImm(lngPtId).Tables(0)
+        Assert.Equal(2, dtBeni.Rows.Count)
+        Assert.Equal("Magazzino", dtBeni.Rows(0)("desc_immobile"))
+        Assert.Equal(0L, objDatalayer.DelBeneImm(CLng(dtBeni.Rows(0)("table_id"))))
+        Assert.Equal(0L, objDatalayer.AdjournQR_TrasfImmob(lngPtId))
+        Assert.Equal({0D, 70.5D, 0D, 70.5D}, TestDatabase.QuadroAmounts(objDatalayer, lngPtId, "trasf_immob"))
+        Assert.Equal("Ex scuola", objDatalayer.GetPrintedListBeniImm(lngPtId).Tables(0).Rows(0)("desc_immobile"))
+    End Sub
+
+End Class
