@@ -142,8 +142,12 @@ LocalErr:
 	Private Sub EmptyForm()
 		On Error GoTo LocalErr
 
+		' Clearing the selection moves the list's position back to the first work, and the combo
+		' follows it when another work was selected; the second call, from there, stays cleared.
+		' Both come before the labels are emptied, as each selection fills them.
+		n_prog.SelectedValue = 0L
+		n_prog.SelectedValue = 0L
 		descrizione.Text = ""
-		n_prog.SelectedValue = 0
 		cod_interv_amm.Text = ""
 		txtDescImm.Text = ""
 		tipo_prop.Checked = True

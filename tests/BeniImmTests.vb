@@ -25,4 +25,26 @@ Public Class BeniImmTests
         Assert.Equal("Ex scuola", objDatalayer.GetPrintedListBeniImm(lngPtId).Tables(0).Rows(0)("desc_immobile"))
     End Sub
 
+    ''' <summary>
+    ''' After a property has been shown, a new property starts with no work picked, so Salva asks
+    ''' for one.
+    ''' </summary>
+    <Fact>
+    Public Sub ANewPropertyStartsWithNoWork()
+        Dim objDatalayer As CDatalayer = TestDatabase.Open()
+        Dim lngPtId As Long = TestDatabase.CreatePT(objDatalayer, 2024)
+        Dim lngNProg1 As Long = TestDatabase.AddIntTrienn(objDatalayer, "2024", "Strada", 100D)
+        Dim lngNProg2 As Long = TestDatabase.AddIntTrienn(objDatalayer, "2025", "Scuola", 200D)
+        Assert.Equal(0L, objDatalayer.InsModBeneImm(lngPtId, lngNProg1, 0, "Magazzino", "Y", "N", 50D, "2024"))
+
+        Using frmBeniImm As New FListBeniImm
+            frmBeniImm.Show()
+            frmBeniImm.dtgBeniImm.CurrentCell = New System.Windows.Forms.DataGridCell(1, 1)
+            Assert.Equal(lngNProg2, CLng(frmBeniImm.n_prog.SelectedValue))
+            frmBeniImm.btnNew.PerformClick()
+            Assert.Equal("", frmBeniImm.descrizione.Text)
+            Assert.Equal(-1, frmBeniImm.n_prog.SelectedIndex)
+        End Using
+    End Sub
+
 End Class
