@@ -544,13 +544,14 @@ LocalError:
 
       bln_update = False
       ' The new intervention takes the next number after the highest in the PT, or 1 for an empty
-      ' PT. It gets the same value as order_id, so it goes after every existing position.
+      ' PT. Its order_id is the position after the last one, the PT's count of interventions plus
+      ' one: after a deletion the positions are renumbered, while n_progressivo keeps its gap.
       n_progressivo = GetMaxProgressivo(lngPtId) + 1
 
       ' The six ? markers are bound by position, not by name, in this order: cod_interv_amm,
       ' anno_intervento, localizzazione_cod_istat, piu_annualita, trasf_immob_flag,
       ' has_int_annuale. The UPDATE below keeps the same order, so one set of AddWithValue calls
-      ' serves both.
+      ' serves both; the INSERT's seventh, the PT whose interventions are counted, comes last.
       strSQL = "INSERT INTO Interventi_triennali " & _
                "(n_progressivo, cod_interv_amm, anno_intervento, localizzazione_cod_istat, descrizione_interv, tipo_opera, id_categoria, piu_annualita, " & _
                "costo_stimato_1, costo_stimato_2, costo_stimato_3, costo_stimato_tot, trasf_immob_flag, tipo_apporto_capitale, imp_capitale_privato, pt_id, has_int_annuale, order_id) " & _
@@ -558,7 +559,8 @@ LocalError:
                         "'" & Apici(descrizione_interv) & "', " & tipo_opera & ", " & id_categoria & ", " & _
                         "?, " & GetMoneyForDB(costo_stimato_1, m_db_separator, m_sys_separator) & ", " & GetMoneyForDB(costo_stimato_2, m_db_separator, m_sys_separator) & ", " & GetMoneyForDB(costo_stimato_3, m_db_separator, m_sys_separator) & ", " & _
                         "" & GetMoneyForDB(costo_stimato_tot, m_db_separator, m_sys_separator) & ", ?, " & tipo_apporto_capitale & ", " & _
-                        "" & GetMoneyForDB(imp_capitale_privato, m_db_separator, m_sys_separator) & ", " & lngPtId & ", ?, " & n_progressivo & ")"
+                        "" & GetMoneyForDB(imp_capitale_privato, m_db_separator, m_sys_separator) & ", " & lngPtId & ", ?, " & _
+                        "(SELECT COUNT(*) + 1 FROM Interventi_triennali WHERE pt_id=?))"
     Else
       bln_update = True
 
@@ -587,6 +589,7 @@ LocalError:
     cmdLocal.Parameters.AddWithValue("?", If(piu_annualita, ""))
     cmdLocal.Parameters.AddWithValue("?", If(trasf_immob_flag, ""))
     cmdLocal.Parameters.AddWithValue("?", If(strHasIntAnnuale, ""))
+    If Not bln_update Then cmdLocal.Parameters.AddWithValue("?", lngPtId)
     cmdLocal.ExecuteNonQuery()
 
     m_cnn.Close()
@@ -3330,7 +3333,10 @@ LocalError:
 
     On Error GoTo LocalError
 
-    strSQL = "SELECT order_id, pt_id FROM Interventi_triennali " & _
+    ' The last position is the highest order_id of the same PT. It is not the highest
+    ' n_progressivo: a deletion renumbers the positions and leaves n_progressivo with its gap.
+    strSQL = "SELECT order_id, pt_id, (SELECT MAX(order_id) FROM Interventi_triennali AS IT " & _
+             "WHERE IT.pt_id=Interventi_triennali.pt_id) AS max_order_id FROM Interventi_triennali " & _
              "WHERE table_id=" & lngIntTriennID
 
     m_cnn.Open()
@@ -3343,12 +3349,10 @@ LocalError:
     dstLocal = New DataSet
     adpLocal.Fill(dstLocal)
 
-    ' Closed before GetMaxProgressivo, which opens the connection itself.
     m_cnn.Close()
 
     If dstLocal.Tables(0).Rows.Count = 1 Then
-      ' The last position is taken to be the highest n_progressivo of the same PT.
-      If dstLocal.Tables(0).Rows(0).Item("order_id") < GetMaxProgressivo(dstLocal.Tables(0).Rows(0).Item("pt_id")) Then
+      If dstLocal.Tables(0).Rows(0).Item("order_id") < dstLocal.Tables(0).Rows(0).Item("max_order_id") Then
         CanMoveDownIntTrienn = True
       Else
         CanMoveDownIntTrienn = False

@@ -25,14 +25,14 @@ ErrExit:
     Public Function ImportPt(ByVal lngPtId As Long, ByVal strXML As String) As Long
         On Error GoTo ErrExit
 
-        ' This runs before the file is checked, so a file rejected by VerifyXml still leaves the
-        ' stored programme empty.
-        ResetProgrammazione(lngPtId)
-
         If VerifyXml(lngPtId, strXML) = False Then
             ShowErr(-151515, "CImport_1_0_7.ImportPt", "File XML non corretto.")
             Return -151515
         End If
+
+        ' This runs once the file is checked, so a file rejected by VerifyXml leaves the stored
+        ' programme as it was.
+        ResetProgrammazione(lngPtId)
 
         ' The funding table is saved before the works. An error part way through the works leaves
         ' the funding table and earlier works in place.

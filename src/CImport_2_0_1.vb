@@ -24,15 +24,15 @@ ErrorHandler:
     Public Function ImportPt(ByVal lngPtId As Long, ByVal strAmmCodFisc As String, ByVal lngIdEnte As Long, ByVal lngAmmID As Long, ByVal strXML As String) As Long
         On Error GoTo ErrorHandler
 
-        ' This reset runs before VerifyXml, so it happens even when the file is then rejected with
-        ' -151515.
-        Call ResetProgrammazione(lngPtId)
         ' Returns -151515 when the file does not match the plan, and 0 when all three sections are
         ' stored.
         If Not VerifyXml(lngPtId, strAmmCodFisc, lngIdEnte, lngAmmID, strXML) Then
             mcommon.ShowErr(-151515, "CImport_2_0_1.ImportPt", "File XML non corretto.")
             ImportPt = -151515
         Else
+            ' The reset runs only for a file that matches the plan, so a rejected one leaves the
+            ' stored plan as it was.
+            Call ResetProgrammazione(lngPtId)
             ' Each step raises when its section is missing, so a later missing section leaves the
             ' earlier sections already stored.
             Call InsNoteSchede(lngPtId, strXML)

@@ -122,14 +122,15 @@ Dim strSQL As String
 
         Exit Function
 ErrorHandler:
+        m_cnn.Close()
         ResetProgrammazione = Err.Number
         Err.Raise(Err.Number, "CImport_2_0_1_DL.ResetProgrammazione", Err.Description)
         Exit Function
     End Function
 
     ''' <summary>
-    ''' Returns 0 when the programme is not found or not unique. On error it returns the error
-    ''' number in place of a year.
+    ''' Returns 0 when the programme is not found or not unique. An error, a NULL year included, is
+    ''' raised to the caller, so that no error number is taken for a year.
     ''' </summary>
     Public Function GetAnnoByPTId(ByVal lngPtId As Long) As Long
         On Error GoTo ErrorHandler
@@ -169,7 +170,7 @@ Dim strSQL As String
 ErrorHandler:
         m_cnn.Close()
         GetAnnoByPTId = Err.Number
-        ShowErr(Err.Number, "CImport_2_0_1_DL.GetAnnoByPTId", Err.Description)
+        Err.Raise(Err.Number, "CImport_2_0_1_DL.GetAnnoByPTId", Err.Description)
     End Function
     ''' <summary>
     ''' Writes the funding table for one programme. Amounts and totals are stored as passed in; no
@@ -231,6 +232,7 @@ Dim strSQL As String
 
         Exit Function
 ErrorHandler:
+        m_cnn.Close()
         InsQuadroRisorse = Err.Number
         Err.Raise(Err.Number, "CImport_2_0_1_DL.CDatalayer.InsQuadroRisorse", Err.Description)
         Exit Function
@@ -297,6 +299,7 @@ Dim strSQL As String
 
         Exit Function
 ErrorHandler:
+        m_cnn.Close()
         InsIntTrienn = Err.Number
         Err.Raise(Err.Number, "CImport_2_0_1_DL.insIntTrienn", Err.Description)
         Exit Function
@@ -346,7 +349,7 @@ Dim strSQL As String
 ErrorHandler:
         m_cnn.Close()
         GetMaxProgressivo = Err.Number
-        ShowErr(Err.Number, "CImport_2_0_1_DL.GetMaxProgressivo", Err.Description)
+        Err.Raise(Err.Number, "CImport_2_0_1_DL.GetMaxProgressivo", Err.Description)
     End Function
     ''' <summary>
     ''' The matching three-year work must already be stored, since its id is found by programme and
@@ -398,6 +401,7 @@ Dim strSQL As String
 
         Exit Function
 ErrorHandler:
+        m_cnn.Close()
         InsIntAnnuale = Err.Number
         Err.Raise(Err.Number, "CImport_2_0_1_DL.InsIntAnnuale", Err.Description)
         Exit Function
@@ -448,7 +452,7 @@ Dim strSQL As String
 ErrorHandler:
         m_cnn.Close()
         GetIntTriennID = Err.Number
-        ShowErr(Err.Number, "CImport_2_0_1_DL.GetIntTriennID", Err.Description)
+        Err.Raise(Err.Number, "CImport_2_0_1_DL.GetIntTriennID", Err.Description)
     End Function
     ''' <summary>
     ''' Returns the id of the procedure manager with this tax code, inserting one only when none
@@ -482,7 +486,7 @@ Dim strSQL As String
 ErrorHandler:
         m_cnn.Close()
         InsRproc = Err.Number
-        ShowErr(Err.Number, "CImport_2_0_1_DL.InsRproc", Err.Description)
+        Err.Raise(Err.Number, "CImport_2_0_1_DL.InsRproc", Err.Description)
     End Function
 
     ''' <summary>
@@ -530,7 +534,7 @@ Dim strSQL As String
 ErrorHandler:
         m_cnn.Close()
         GetOtherRprocByCodFisc = Err.Number
-        ShowErr(Err.Number, "CImport_2_0_1_DL.GetOtherRprocByCodFisc", Err.Description)
+        Err.Raise(Err.Number, "CImport_2_0_1_DL.GetOtherRprocByCodFisc", Err.Description)
     End Function
     ''' <summary>
     ''' The property is attached to the three-year work found by programme and progressive number,
@@ -607,6 +611,7 @@ Dim strSQL As String
 
         Exit Function
 ErrorHandler:
+        m_cnn.Close()
         InsNoteSchede = Err.Number
         Err.Raise(Err.Number, "CImport_2_0_1_DL.InsNoteSchede", Err.Description)
         Exit Function

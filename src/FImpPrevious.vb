@@ -97,7 +97,8 @@ LOCAL_ERR:
 
         HideProgressBar()
 
-        MsgBox("Importazione programmazione triennale terminata.", vbOKOnly + vbInformation)
+        ' A failed import has shown its error already.
+        If lngAck = 0 Then MsgBox("Importazione programmazione triennale terminata.", vbOKOnly + vbInformation)
 
         Me.Close()
 

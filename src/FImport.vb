@@ -46,14 +46,16 @@ errHandler:
                 ' With no resolver, external DTDs and entities are not fetched while the file
                 ' loads.
                 oDomDoc.XmlResolver = Nothing
-                oDomDoc.Load(oFDlg.OpenFile())
+                Using objStream As System.IO.Stream = oFDlg.OpenFile()
+                    oDomDoc.Load(objStream)
+                End Using
 
                 ' A file with no hiprog3_version node goes to the 1.0.7 import as raw XML
                 ' text. That form parses the text again itself.
                 If oDomDoc.SelectNodes("//setup_info/hiprog3_version").Count = 0 Then
                     'questo è un file di programmazione 1.0.7
                     Dim oForm As New FImport_1_0_7(oDomDoc.InnerXml)
-                    oForm.ShowDialog(Me)
+                    If oForm.ShowDialog(Me) <> DialogResult.OK Then nErr = -10
                 Else
                     ' A tagged file must also carry amm_codfisc, or it is rejected with
                     ' -161616.
@@ -78,7 +80,7 @@ errHandler:
                     Select Case strVerXML.Substring(0, 3)
                         Case "2.0", "2.1"
                             Dim oForm As New FImport_2_0_1(strAmmCodFisc, lngIdEnte, m_curr_amm, oDomDoc.InnerXml)
-                            oForm.ShowDialog(Me)
+                            If oForm.ShowDialog(Me) <> DialogResult.OK Then nErr = -10
                         Case Else
                             ShowErr(-171717, "FImport", "File XML non riconosciuto (versione non valida).")
                             nErr = -171717
@@ -89,8 +91,8 @@ errHandler:
 
                 oDomDoc = Nothing
 
-                ' The import forms show their own errors and close themselves, so this message
-                ' follows whatever they did.
+                ' The import forms show their own errors and close themselves; this message follows
+                ' only an import that answered OK.
                 If nErr = 0 Then
                     MsgBox("Importazione della programmazione triennale terminata.", MsgBoxStyle.Information)
                     Me.Close()

@@ -454,27 +454,31 @@ errHandler:
     End Function
 
     ''' <summary>
-    ''' Runs the whole import once the form has focus. The reset comes before the check, so a
-    ''' rejected file still leaves the programme emptied.
+    ''' Runs the whole import the first time the form has focus. The check comes before the
+    ''' reset, so a rejected file leaves the programme as it was.
     ''' </summary>
     Private Sub FImport_1_0_7_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.GotFocus
         On Error GoTo errHandler
 
-        'cancello tutti i dati della programmazione da importare
-        ResetProgrammazione(m_curr_pt)
+        ' Focus comes back when a message box closes: the import must not start again.
+        RemoveHandler MyBase.GotFocus, AddressOf FImport_1_0_7_GotFocus
 
-        ' On a rejected file the form stays open. Each later GotFocus repeats the reset and
-        ' the check.
+        ' On a rejected file the form closes, as it does after an error.
         If Not VerifyXml(m_curr_pt, m_strXML) Then
             ShowErr(-151515, "FImport_1_0_7.ImportPt", "File XML non corretto.")
-
+            Me.Close()
             Exit Sub
         End If
+
+        'cancello tutti i dati della programmazione da importare
+        ResetProgrammazione(m_curr_pt)
 
         ' The funding table goes in before the works. Each step parses the same text again.
         InsQuadroRisorse(m_curr_pt, m_strXML)
         InsInterventi(m_curr_pt, m_strXML)
 
+        ' Only a completed import answers OK, which FImport takes for its message.
+        Me.DialogResult = DialogResult.OK
         Me.Close()
 
         Exit Sub

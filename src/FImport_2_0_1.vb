@@ -365,25 +365,28 @@ ErrorHandler:
     End Sub
 
     ''' <summary>
-    ''' Runs each time the form receives focus. The order is reset, verify, notes, resources, works.
-    ''' Any error raised by these steps lands in the handler below, which shows it and closes the
-    ''' form.
+    ''' Runs the first time the form receives focus. The order is verify, reset, notes, resources,
+    ''' works. Any error raised by these steps lands in the handler below, which shows it and closes
+    ''' the form.
     ''' </summary>
     Private Sub FImport_2_0_1_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.GotFocus
 
         On Error GoTo ErrorHandler
 
-        'azzeramento programmazione precedente
-        ResetProgrammazione(m_curr_pt)
+        ' Focus comes back when a message box closes: the import must not start again.
+        RemoveHandler MyBase.GotFocus, AddressOf FImport_2_0_1_GotFocus
 
         'verifiche preliminari su dati xml: stesso codice fiscale, ente e programmazione
         If Not VerifyXml(m_curr_pt, m_strAmmCodFisc, m_lngIdEnte, m_lngAmmID, m_strXML) Then
-            ' When verification fails, the error is shown and the form closes before any notes,
-            ' resources or works are inserted.
+            ' When verification fails, the error is shown and the form closes before the stored
+            ' programme is reset and before any notes, resources or works are inserted.
             ShowErr(-151515, "CImport_2_0_1.ImportPt", "File XML non corretto.")
             Me.Close()
             Exit Sub
         End If
+
+        'azzeramento programmazione precedente
+        ResetProgrammazione(m_curr_pt)
 
         'Note alle schede
         InsNoteSchede(m_curr_pt, m_strXML)
@@ -394,7 +397,8 @@ ErrorHandler:
         'interventi
         InsInterventi(m_curr_pt, m_strXML)
 
-
+        ' Only a completed import answers OK, which FImport takes for its message.
+        Me.DialogResult = DialogResult.OK
         Me.Close()
 
         Exit Sub

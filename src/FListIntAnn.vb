@@ -253,7 +253,8 @@ L0:
             Dim i As Long
             If Not rec1.Tables(0).Rows(0).Item("priorita") Is System.DBNull.Value Then
                 For i = 0 To 3
-                    If Me.priorita.Items(i) = rec1.Tables(0).Rows(0).Item("priorita") Then
+                    ' The stored priority is compared as text: the "- seleziona -" item is no number.
+                    If Me.priorita.Items(i) = CStr(rec1.Tables(0).Rows(0).Item("priorita")) Then
                         priorita.SelectedIndex = i
                     End If
                 Next i
@@ -510,6 +511,7 @@ L0:
 
         printIntAnn = New FPrintIntAnn
         printIntAnn.ShowDialog(Me)
+        printIntAnn.Dispose()
         Exit Sub
 L0:
         ShowErr(Err.Number, "FListIntAnn.btnPrint_Click ", Err.Description)

@@ -930,7 +930,7 @@ errHandler:
         Call ShowErr(Err.Number, "FListIntTrienn.CalCostiTot ", Err.Description)
     End Sub
 
-    Private Sub costi_1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles costi_1.KeyPress
+    Private Sub costi_1_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles costi_1.TextChanged
         On Error GoTo errHandler
 
         Call CalCostiTot()
@@ -940,7 +940,7 @@ errHandler:
         Call ShowErr(Err.Number, "FListIntTrienn.costi_1_GotFocus ", Err.Description)
     End Sub
 
-    Private Sub costi_2_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles costi_2.KeyPress
+    Private Sub costi_2_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles costi_2.TextChanged
         On Error GoTo errHandler
 
         Call CalCostiTot()
@@ -950,7 +950,7 @@ errHandler:
         Call ShowErr(Err.Number, "FListIntTrienn.costi_2_GotFocus ", Err.Description)
     End Sub
 
-    Private Sub costi_3_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles costi_3.KeyPress
+    Private Sub costi_3_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles costi_3.TextChanged
         On Error GoTo errHandler
 
         Call CalCostiTot()

@@ -27,12 +27,12 @@ ErrorHandler:
         data_set = m_CDatalayer.GetNoteSchede(m_curr_pt)
         m_CDatalayer = Nothing
         ' Boxes are filled only when exactly one note row exists; otherwise they keep their empty
-        ' designer text.
+        ' designer text. A NULL note shows as an empty box.
         If data_set.Tables(0).Rows.Count = 1 Then
-            txtNote1.Text = CStr(data_set.Tables(0).Rows(0).Item("note_scheda1"))
-            txtNote2.Text = CStr(data_set.Tables(0).Rows(0).Item("note_scheda2"))
-            txtNote3.Text = CStr(data_set.Tables(0).Rows(0).Item("note_scheda3"))
-            txtNote2b.Text = CStr(data_set.Tables(0).Rows(0).Item("note_scheda2b"))
+            txtNote1.Text = data_set.Tables(0).Rows(0).Item("note_scheda1").ToString()
+            txtNote2.Text = data_set.Tables(0).Rows(0).Item("note_scheda2").ToString()
+            txtNote3.Text = data_set.Tables(0).Rows(0).Item("note_scheda3").ToString()
+            txtNote2b.Text = data_set.Tables(0).Rows(0).Item("note_scheda2b").ToString()
             m_curr_note_id = CLng(data_set.Tables(0).Rows(0).Item("table_id"))
         Else
             ' With no single row found the id is 0, and that 0 is what the save call receives.

@@ -48,8 +48,9 @@ Public Class FPrintBeniImm
         ' Get file html da pubblicare nel web browser
         strFileHtml = GetHtmlFile(m_curr_pt)
 
-        ' Crea il file delle stampa (sovrascrive eventuale)
-        fs = New System.IO.StreamWriter(m_curr_file_path, False)
+        ' Crea il file delle stampa (sovrascrive eventuale), in the iso-8859-1 charset that the page
+        ' declares.
+        fs = New System.IO.StreamWriter(m_curr_file_path, False, System.Text.Encoding.GetEncoding("iso-8859-1"))
 
         ' To write a string to a file.
         fs.WriteLine(strFileHtml)

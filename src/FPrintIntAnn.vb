@@ -49,8 +49,9 @@ Public Class FPrintIntAnn
         ' Get file html da pubblicare nel web browser
         strFileHtml = GetHtmlFile(m_curr_pt)
 
-        ' Crea il file delle stampa (sovrascrive eventuale)
-        fs = New System.IO.StreamWriter(m_curr_file_path, False)
+        ' Crea il file delle stampa (sovrascrive eventuale), in the iso-8859-1 charset that the page
+        ' declares.
+        fs = New System.IO.StreamWriter(m_curr_file_path, False, System.Text.Encoding.GetEncoding("iso-8859-1"))
 
         ' To write a string to a file.
         fs.WriteLine(strFileHtml)
@@ -284,7 +285,7 @@ ERR_GetHtmlFile:
             ' TOTALE sits under Cognome, so the sum lands in the Importo annualità column.
             strList = strList & "<tr><td colspan=""4"">&nbsp;</td>" & _
                                 "<td align=""right"">TOTALE</td><td align=""right"">" & GetMoneyForUser(curAnnoN) & "</td>" & _
-                                "<td colspan=""7"">&nbsp;</td></tr></table>"
+                                "<td colspan=""8"">&nbsp;</td></tr></table>"
         End If
 
         ' Replace simbols

@@ -23,8 +23,9 @@ Public Class FPrintIntTrienn
 
         m_curr_file_path = Application.StartupPath & "\print.htm"
         strHTML = GetHtmlFile(m_curr_pt)
-        ' False overwrites the file instead of appending to it.
-        sw = New StreamWriter(m_curr_file_path, False)
+        ' False overwrites the file instead of appending to it. It is written in the iso-8859-1
+        ' charset that the page declares.
+        sw = New StreamWriter(m_curr_file_path, False, System.Text.Encoding.GetEncoding("iso-8859-1"))
         sw.WriteLine(strHTML)
         sw.Close()
 

@@ -8,12 +8,14 @@ Public Class FPrintQuadroRisorse
         ' overwrites the last one, and closing any preview deletes it.
         m_curr_file_path = Application.StartupPath & "\print.htm"
 
-        ' An error inside GetHtmlFile returns an empty result, which is still written and shown.
+        ' An empty result, after an error or with no resources row (the form is then closing), is
+        ' neither written nor shown.
         Dim curr_html_str As String = GetHtmlFile(m_curr_pt)
+        If curr_html_str = "" Then Exit Sub
 
         ' False means overwrite rather than append, so content from an earlier preview never
-        ' remains.
-        Dim sw As New System.IO.StreamWriter(m_curr_file_path, False)
+        ' remains. The file is written in the iso-8859-1 charset that the page declares.
+        Dim sw As New System.IO.StreamWriter(m_curr_file_path, False, System.Text.Encoding.GetEncoding("iso-8859-1"))
 
         sw.WriteLine(curr_html_str)
 

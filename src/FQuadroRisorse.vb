@@ -590,6 +590,7 @@ Err_Renamed:
         ' Opens as a modal dialog owned by this form, so this form takes no input until the dialog
         ' is closed.
         win.ShowDialog(Me)
+        win.Dispose()
 
         Exit Sub
 
@@ -605,6 +606,7 @@ Err_Renamed:
         ' Also modal and owned by this form. Edits that have not been saved stay on screen while
         ' the dialog is open.
         win.ShowDialog(Me)
+        win.Dispose()
 
         Exit Sub
 

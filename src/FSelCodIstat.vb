@@ -24,8 +24,9 @@ Public Class FSelCodIstat
 
         ' Stores all three levels so the next opening without a code can rebuild the cascade.
         SaveSetting(Application.ProductName, "Settings", "LAST_REG_SELECTED", regioni.SelectedValue)
-        SaveSetting(Application.ProductName, "Settings", "LAST_PROV_SELECTED", province.SelectedValue)
-        SaveSetting(Application.ProductName, "Settings", "LAST_COM_SELECTED", comuni.SelectedValue)
+        ' A list that was never filled has no value: it is stored as "", which stops the cascade.
+        SaveSetting(Application.ProductName, "Settings", "LAST_PROV_SELECTED", If(province.SelectedValue, ""))
+        SaveSetting(Application.ProductName, "Settings", "LAST_COM_SELECTED", If(comuni.SelectedValue, ""))
         ' Close ends the modal dialog; a form shown with ShowDialog is not disposed by Close, so the
         ' caller can still read the choice through GetCodIstat. Cancelling clears it first.
         Me.Close()
@@ -114,6 +115,9 @@ ErrorHandler:
 
         On Error GoTo ErrorHandler
 
+        ' Another region empties the lists below it, so that none keeps a place of the one before.
+        province.DataSource = Nothing
+        comuni.DataSource = Nothing
         m_cod_istat = regioni.SelectedValue
         ' SelectedValue is Nothing when no row is selected; then the dependent lists are left as
         ' they are.
@@ -199,6 +203,8 @@ ErrorHandler:
     Private Sub province_SelectedValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles province.SelectedValueChanged
         On Error GoTo ErrorHandler
 
+        ' Another province empties the list of municipalities, so that none of the one before is kept.
+        comuni.DataSource = Nothing
         m_cod_istat = province.SelectedValue
         If Not m_cod_istat Is Nothing Then
             ' Digits 4 to 6 hold the province; "000" means only the region is chosen.

@@ -70,7 +70,7 @@ ErrorHandler:
         End If
         Exit Function
 ErrorHandler:
-        GetNewRespProc = Err.Number
+        GetNewRespProc = -1
         ShowErr(Err.Number, "FSelRespProc.GetNewRespProc", Err.Description)
     End Function
 

@@ -97,9 +97,11 @@ ERR_annull:
         ' An id of -1 means the combo is still being loaded.
         If m_curr_amm_id <> -1 Then
 
-            ' Choosing the placeholder clears the fields but leaves the current id as it was.
+            ' Choosing the placeholder clears the fields and, as btnNew does, the current id, so a
+            ' save then creates a new administration.
             If sl_codfisc.SelectedValue = 0 Then
                 Call EmptyForm()
+                m_curr_amm_id = 0
             Else
 
                 ' From now on a save is sent with this id; btnNew and Load set it back to 0.
@@ -186,6 +188,7 @@ ERR_new:
 
         Exit Function
 ERR_VERIFY:
+        VerifyForm = False
         ShowErr(Err.Number, "FSetupAmm.VerifyForm", Err.Description)
     End Function
 #End Region

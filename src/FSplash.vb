@@ -43,6 +43,8 @@ Err_:
 	Private Sub FSplash_Activated(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Activated
 		Dim pctImg As PictureBox
 
+		' The picture is loaded once, at the first activation.
+		RemoveHandler MyBase.Activated, AddressOf FSplash_Activated
 		pctImg = New PictureBox
 		' Top 16 plus height 360 ends the picture at y=376, where lblVersione begins.
 		pctImg.Height = 360

@@ -298,7 +298,8 @@ Err_:
         strString = Replace(strString, "&", "&#38;")
         strString = Replace(strString, "<", "&lt;")
         strString = Replace(strString, ">", "&gt;")
-        strString = Replace(strString, "&nbsp;", "&#160;")
+        ' Its "&" is already escaped above.
+        strString = Replace(strString, "&#38;nbsp;", "&#160;")
 
         Return strString
 

@@ -15,8 +15,12 @@ Namespace AxSHDocVw
             Me.ScrollBars = ScrollBars.Both
         End Sub
 
+        ''' <summary>
+        ''' Reads the page in the iso-8859-1 charset that every page of the program declares, as the
+        ''' browser does.
+        ''' </summary>
         Public Sub Navigate(ByVal strURL As String)
-            Text = System.IO.File.ReadAllText(strURL)
+            Text = System.IO.File.ReadAllText(strURL, System.Text.Encoding.GetEncoding("iso-8859-1"))
         End Sub
 
         Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit

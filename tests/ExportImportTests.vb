@@ -62,4 +62,22 @@ Public Class ExportImportTests
                                                   CDec(objQuadro("imp_trasf_immob_1")), CDec(objQuadro("imp_1_totale"))})
     End Sub
 
+    ''' <summary>
+    ''' A file of another year is rejected with one message, and the programme keeps its works.
+    ''' </summary>
+    <Fact>
+    Public Sub AFileOfAnotherYearLeavesTheProgrammeAsItWas()
+        Dim strXml As String = ExportedProgramme(TestDatabase.Open())
+        Dim objDatalayer As CDatalayer = TestDatabase.Open()
+        Dim lngPtId As Long = TestDatabase.CreatePT(objDatalayer, 2025)
+
+        TestDatabase.AddIntTrienn(objDatalayer, "2025", "Ponte", 100D)
+        Assert.Equal({"Errore..."}, TestDatabase.ClosingMessages(Sub() TestDatabase.ImportOnFocus(New FImport_2_0_1("80012345678", 7, m_curr_amm, strXml))))
+        Assert.Equal({"Errore..."}, TestDatabase.ClosingMessages(Sub() Assert.Equal(-151515L, New CImport_2_0_1().ImportPt(lngPtId, "80012345678", 7, m_curr_amm, strXml))))
+
+        Dim dtTrienn As DataTable = objDatalayer.GetListIntTrienn(lngPtId).Tables(0)
+        Assert.Equal(1, dtTrienn.Rows.Count)
+        Assert.Equal("Ponte", dtTrienn.Rows(0)("descrizione_interv"))
+    End Sub
+
 End Class

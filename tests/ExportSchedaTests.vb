@@ -66,4 +66,21 @@ Public Class ExportSchedaTests
         Assert.Contains("Ex scuola elementare", strHtml)
     End Sub
 
+    ''' <summary>
+    ''' The preview (FPrintQuadroRisorse) shows accented names as they were typed.
+    ''' </summary>
+    <Fact>
+    Public Sub ThePreviewShowsAccentedNames()
+        Dim objDatalayer As CDatalayer = TestDatabase.Open()
+        Dim lngPtId As Long = TestDatabase.CreatePT(objDatalayer, 2024)
+
+        objDatalayer.InsModAmministrazione(m_curr_amm, "80012345678", 7, "Comune di Prova", "Niccolò", "Sarà")
+        objDatalayer.InsModQuadroRisorse(lngPtId, 1D, 0D, 0D, 1D, 0D, 0D, 0D, 0D, 0D, 0D, 0D, 0D, 0D, 0D, 0D, 0D, _
+                                         0D, 0D, 0D, 0D, 0D, 0D, 0D, 0D, 1D, 0D, 0D)
+        Using frmPrint As New FPrintQuadroRisorse
+            frmPrint.Show()
+            Assert.Contains("(Niccolò Sarà)", frmPrint.AxWebBrowser1.Text)
+        End Using
+    End Sub
+
 End Class

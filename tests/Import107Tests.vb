@@ -53,4 +53,21 @@ Public Class Import107Tests
         Assert.Equal("Strada provinciale", dtBeni.Rows(0)("descrizione_interv"))
     End Sub
 
+    ''' <summary>
+    ''' A file of another year is rejected with one message, and the programme keeps its works.
+    ''' </summary>
+    <Fact>
+    Public Sub AFileOfAnotherYearLeavesTheProgrammeAsItWas()
+        Dim objDatalayer As CDatalayer = TestDatabase.Open()
+        Dim lngPtId As Long = TestDatabase.CreatePT(objDatalayer, 2023)
+
+        TestDatabase.AddIntTrienn(objDatalayer, "2023", "Ponte", 100D)
+        Assert.Equal({"Errore..."}, TestDatabase.ClosingMessages(Sub() TestDatabase.ImportOnFocus(New FImport_1_0_7(XML_107))))
+        Assert.Equal({"Errore..."}, TestDatabase.ClosingMessages(Sub() Assert.Equal(-151515L, New CImport_1_0_7().ImportPt(lngPtId, XML_107))))
+
+        Dim dtTrienn As DataTable = objDatalayer.GetListIntTrienn(lngPtId).Tables(0)
+        Assert.Equal(1, dtTrienn.Rows.Count)
+        Assert.Equal("Ponte", dtTrienn.Rows(0)("descrizione_interv"))
+    End Sub
+
 End Class

@@ -50,6 +50,48 @@ Public Class IntTriennTests
     End Sub
 
     ''' <summary>
+    ''' A deletion renumbers the positions and leaves a gap in the numbers: the last work can't move
+    ''' down, and a work added afterwards takes the next position.
+    ''' </summary>
+    <Fact>
+    Public Sub AfterADeletionTheArrowsFollowThePositions()
+        Dim objDatalayer As CDatalayer = TestDatabase.Open()
+        Dim lngPtId As Long = TestDatabase.CreatePT(objDatalayer, 2024)
+
+        TestDatabase.AddIntTrienn(objDatalayer, "2024", "Strada", 100D)
+        TestDatabase.AddIntTrienn(objDatalayer, "2024", "Scuola", 200D)
+        TestDatabase.AddIntTrienn(objDatalayer, "2024", "Piazza", 300D)
+        Assert.Equal(0L, objDatalayer.DelIntTrienn(lngPtId, 2))
+        Assert.False(objDatalayer.CanMoveDownIntTrienn(objDatalayer.GetIntTriennID(lngPtId, 3)))
+
+        TestDatabase.AddIntTrienn(objDatalayer, "2024", "Ponte", 400D)
+        Assert.True(objDatalayer.CanMoveDownIntTrienn(objDatalayer.GetIntTriennID(lngPtId, 3)))
+        objDatalayer.MoveDownIntTrienn(objDatalayer.GetIntTriennID(lngPtId, 3))
+        Assert.Equal({"Strada 1/1", "Ponte 4/2", "Piazza 3/3"}, Descriptions(objDatalayer, lngPtId))
+    End Sub
+
+    ''' <summary>
+    ''' Seleziona (FSelCodIstat): a region alone is inserted as the place, with no municipality of
+    ''' the place shown before.
+    ''' </summary>
+    <Fact>
+    Public Sub ARegionAloneIsInsertedAsThePlace()
+        Dim strDescComune As String = ""
+
+        TestDatabase.Open()
+        Using frmSelCodIstat As New FSelCodIstat("001001272")
+            frmSelCodIstat.Show()
+            frmSelCodIstat.regioni.SelectedValue = "009000000"
+            Assert.Empty(TestDatabase.ClosingMessages(Sub() frmSelCodIstat.btnSave.PerformClick()))
+            Assert.Equal("009000000", frmSelCodIstat.GetCodIstat(strDescComune))
+        End Using
+        Using frmSelCodIstat As New FSelCodIstat("")
+            frmSelCodIstat.Show()
+            Assert.Equal("009000000", frmSelCodIstat.GetCodIstat(strDescComune))
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' After a work with a category and private capital has been shown, a new work starts from
     ''' the "- seleziona -" rows.
     ''' </summary>
@@ -64,6 +106,11 @@ Public Class IntTriennTests
             Assert.Equal(New Object() {1L, 1L}, New Object() {frmIntTrienn.categoria.SelectedValue, frmIntTrienn.tipologia_cap_priv.SelectedValue})
             frmIntTrienn.btnNew.PerformClick()
             Assert.Equal(New Object() {0L, 0L}, New Object() {frmIntTrienn.categoria.SelectedValue, frmIntTrienn.tipologia_cap_priv.SelectedValue})
+
+            ' The total follows each yearly cost as it is typed.
+            frmIntTrienn.costi_1.Text = "1.000"
+            frmIntTrienn.costi_3.Text = "50,5"
+            Assert.Equal(GetMoneyForUser(1050.5D), frmIntTrienn.costi_tot.Text)
         End Using
     End Sub
 

@@ -27,6 +27,29 @@ Public Class SetupAmmTests
         Assert.Equal(1, objDatalayer.GetAmministrazioni().Tables(0).Rows.Count)
     End Sub
 
+    ''' <summary>
+    ''' Choosing "- seleziona -" after an administration has been shown starts a new one.
+    ''' </summary>
+    <Fact>
+    Public Sub ThePlaceholderAfterAnAdministrationSavesANewOne()
+        Dim objDatalayer As CDatalayer = TestDatabase.Open()
+
+        Assert.Equal(0L, objDatalayer.InsModAmministrazione(0, "01307110484", 1234, "Comune di Firenze", "Mario", "Rossi"))
+        Using frmSetupAmm As New FSetupAmm
+            frmSetupAmm.Show()
+            frmSetupAmm.sl_codfisc.SelectedValue = objDatalayer.GetIDAmmByCodFisc("01307110484", 1234)
+            Assert.Equal("Comune di Firenze", frmSetupAmm.txtDenominazione.Text)
+            frmSetupAmm.sl_codfisc.SelectedValue = 0L
+            frmSetupAmm.txtcodfisc.Text = "00411820478"
+            frmSetupAmm.txtIdAmm.Text = "5678"
+            frmSetupAmm.txtDenominazione.Text = "Comune di Pistoia"
+            frmSetupAmm.btnSave.PerformClick()
+        End Using
+
+        Assert.Equal(2, objDatalayer.GetAmministrazioni().Tables(0).Rows.Count)
+        Assert.Equal("Comune di Firenze", objDatalayer.GetAmministrazione(objDatalayer.GetIDAmmByCodFisc("01307110484", 1234)).Tables(0).Rows(0)("denominazione"))
+    End Sub
+
     <Fact>
     Public Sub ThePartitaIvaHasElevenDigits()
         Assert.True(IsPartitaIva("01307110484"))

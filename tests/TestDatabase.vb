@@ -86,4 +86,27 @@ Module TestDatabase
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Runs objAction, closing each message box as it opens (at most five), and returns their
+    ''' captions.
+    ''' </summary>
+    Function ClosingMessages(ByVal objAction As Action) As List(Of String)
+        Dim objCaptions As New List(Of String)
+        Dim objTimer As New System.Windows.Forms.Timer()
+
+        objTimer.Interval = 100
+        AddHandler objTimer.Tick, Sub()
+                                      For Each frmOpen As System.Windows.Forms.Form In System.Windows.Forms.Application.OpenForms.Cast(Of System.Windows.Forms.Form)().ToList()
+                                          If frmOpen.GetType().Name = "MessageBoxForm" AndAlso objCaptions.Count < 5 Then
+                                              objCaptions.Add(frmOpen.Text)
+                                              frmOpen.Close()
+                                          End If
+                                      Next
+                                  End Sub
+        objTimer.Start()
+        objAction()
+        objTimer.Stop()
+        Return objCaptions
+    End Function
+
 End Module
