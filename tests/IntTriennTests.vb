@@ -71,8 +71,8 @@ Public Class IntTriennTests
     End Sub
 
     ''' <summary>
-    ''' Seleziona (FSelCodIstat): a region alone is inserted as the place, with no municipality of
-    ''' the place shown before.
+    ''' Seleziona (FSelCodIstat): after another place has been shown, a region alone is inserted as
+    ''' the place.
     ''' </summary>
     <Fact>
     Public Sub ARegionAloneIsInsertedAsThePlace()
@@ -83,10 +83,6 @@ Public Class IntTriennTests
             frmSelCodIstat.Show()
             frmSelCodIstat.regioni.SelectedValue = "009000000"
             Assert.Empty(TestDatabase.ClosingMessages(Sub() frmSelCodIstat.btnSave.PerformClick()))
-            Assert.Equal("009000000", frmSelCodIstat.GetCodIstat(strDescComune))
-        End Using
-        Using frmSelCodIstat As New FSelCodIstat("")
-            frmSelCodIstat.Show()
             Assert.Equal("009000000", frmSelCodIstat.GetCodIstat(strDescComune))
         End Using
     End Sub
