@@ -22,16 +22,16 @@ Public Class CDatalayer
 
     ' The Access database is the file with this name beside the executable, opened through the Jet
     ' 4.0 provider.
-    m_strDBName = Application.StartupPath & "\support.dll"
+    m_strDBName = Application.StartupPath & "\" & DB_NAME
 
     ' A missing file returns -1 without creating m_cnn.
     If ExistFile(m_strDBName) Then
       m_cnn = New OleDbConnection
-      m_cnn.ConnectionString = "PROVIDER=MICROSOFT.JET.OLEDB.4.0;DATA SOURCE=" & m_strDBName
+      m_cnn.ConnectionString = DB_STRING & m_strDBName
       ' Otherwise the result is TestCnn's: 0 when the file opens, -10 when it does not.
       InitCnn = TestCnn()
     Else
-      InitCnn = -1
+      InitCnn = ERR_NO_DB
     End If
 
     Exit Function
@@ -40,7 +40,7 @@ Public Class CDatalayer
 LocalError:
     ' The Err number becomes the result, while the message is shown with the fixed code -10.
     InitCnn = VB.Err.Number
-    ShowErr(-10, "CDatalayer.InitCnn", VB.Err.Description)
+    ShowErr(ERR_OLEDB_DRIVER_NOT_FOUND, "CDatalayer.InitCnn", VB.Err.Description)
   End Function
 
   'Test della connessione
@@ -53,7 +53,7 @@ LocalError:
 
     'Controlla la disponibilita' della connessione
     If Err.Number <> 0 Then
-      TestCnn = -10
+      TestCnn = ERR_OLEDB_DRIVER_NOT_FOUND
     Else
       TestCnn = 0
     End If
@@ -138,7 +138,7 @@ LocalError:
 
     ' -2, not 1, marks an existing programme; CreatePT hands it on to its own caller.
     If dstLocal.Tables(0).Rows.Count > 0 Then
-      ExistPTByAnnoByAmm = -2
+      ExistPTByAnnoByAmm = ERR_ALREADY_EXIST_PT
     Else
       ExistPTByAnnoByAmm = 0
     End If
@@ -1591,7 +1591,7 @@ LocalError:
     Else
       ' Any row count other than three raises -4, which lands in LocalError and becomes the return
       ' value.
-      Err.Raise(-4, "CDatalayer.AdjournQR_CapPriv", "Errore nel calcolo dei totali dei capitali privati per la programmazione.")
+      Err.Raise(ERR_CALC_TOT_IMP_CAP_PRIV, "CDatalayer.AdjournQR_CapPriv", DESC_ERR_CALC_TOT_IMP_CAP_PRIV)
     End If
 
     cmdLocal = Nothing
@@ -1720,7 +1720,7 @@ LocalError:
 
       imp_trasf_immob_totale = imp_trasf_immob_1 + imp_trasf_immob_2 + imp_trasf_immob_3
     Else
-      Err.Raise(-4, "CDatalayer.AdjournQR_TrasfImmob", "Errore nel calcolo dei totali dei capitali privati per la programmazione.")
+      Err.Raise(ERR_CALC_TOT_IMP_CAP_PRIV, "CDatalayer.AdjournQR_TrasfImmob", DESC_ERR_CALC_TOT_IMP_CAP_PRIV)
     End If
 
     cmdLocal = Nothing
@@ -1983,7 +1983,7 @@ LocalError:
         End Select
       Next i
     Else
-      Err.Raise(-5, "CDatalayer.GetNumElements", "Errore nel riepilogo dei dati della programmazione triennale.")
+      Err.Raise(ERR_RIEP_PT, "CDatalayer.GetNumElements", DESC_ERR_RIEP_PT)
     End If
 
     cmdLocal = Nothing
@@ -2654,10 +2654,8 @@ LocalError:
 
     If dstLocal.Tables(0).Rows.Count > 0 Then
       ' The warning is shown here, so callers only need to test for the -8 result.
-      ExistOtherRprocByCodFisc = -8
-      ShowAlert("Attenzione: esiste già un responsabile del procedimento " & _
-                "con il codice fiscale specificato. Impossibile effettuare " & _
-                "l'inserimento.")
+      ExistOtherRprocByCodFisc = ERR_ALREADY_EXIST_RPROC
+      ShowAlert(DESC_ERR_ALREADY_EXIST_RPROC)
     Else
       ExistOtherRprocByCodFisc = 0
     End If
@@ -3068,7 +3066,7 @@ LocalError:
       If GetIDAmmByCodFisc(strCodFisc, lngIdEnte) > 0 Then
         ' -12 marks an existing administration with the same codice fiscale and id_ente; nothing
         ' is inserted.
-        lngAmmId = -12
+        lngAmmId = ERR_ALREADY_EXIST_CODFISC_AMM
       Else
 
         ' After the insert, the returned value is still the lngAmmId passed in (0 or negative);

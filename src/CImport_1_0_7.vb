@@ -294,7 +294,7 @@ ErrExit:
                 End If
                 ' Adds 350 ms per work. For example, a file with 100 works waits at least 35
                 ' seconds in total.
-                System.Threading.Thread.Sleep(350)
+                System.Threading.Thread.Sleep(SLEEP_TIME_IMP_INT)
             Next
 
         Else

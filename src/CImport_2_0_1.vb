@@ -284,7 +284,7 @@ ErrorHandler:
                     Next
                 End If
                 ' Adds 350 ms per work; for example, 100 works add 35 seconds to the import.
-                Threading.Thread.Sleep(350)
+                Threading.Thread.Sleep(SLEEP_TIME_IMP_INT)
             Next
         Else
             ' Uses the same code -161616 as the other missing-section errors, so the number alone

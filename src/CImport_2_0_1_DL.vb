@@ -13,19 +13,19 @@ Public Class CImport_2_0_1_DL
 
 Dim strCnn As String
 
-        strCnn = Application.StartupPath & "\support.dll"
+        strCnn = Application.StartupPath & "\" & DB_NAME
         If ExistFile(strCnn) Then
             m_cnn = New OleDb.OleDbConnection()
-            m_cnn.ConnectionString = "PROVIDER=MICROSOFT.JET.OLEDB.4.0;DATA SOURCE=" & strCnn
+            m_cnn.ConnectionString = DB_STRING & strCnn
             InitCnn = TestCnn()
         Else
-            InitCnn = -1
+            InitCnn = ERR_NO_DB
         End If
 
         Exit Function
 ErrorHandler:
         InitCnn = Err.Number
-        ShowErr(-10, "CImport_2_0_1_DL.InitCnn", Err.Description)
+        ShowErr(ERR_OLEDB_DRIVER_NOT_FOUND, "CImport_2_0_1_DL.InitCnn", Err.Description)
         Exit Function
     End Function
 
@@ -40,7 +40,7 @@ ErrorHandler:
         m_cnn.Open()
 
         If Err.Number <> 0 Then
-            TestCnn = -10
+            TestCnn = ERR_OLEDB_DRIVER_NOT_FOUND
         Else
             TestCnn = 0
         End If

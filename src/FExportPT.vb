@@ -77,7 +77,7 @@ Partial Public Class FExportPT
                 End If
                 HideProgressBar()
             Else
-                ShowAlert("Attenzione: non è stato indicato il nome del file XML da salvare.")
+                ShowAlert(OBBL_NOME_FILE)
             End If
         End If
 
@@ -87,7 +87,7 @@ ErrorHandler:
     End Sub
     Private Sub ShowProgressBar()
         On Error GoTo ErrorHandler
-        Thread.Sleep(250)
+        Thread.Sleep(SLEEP_TIME_PROGRESS_BAR)
         ProgressBar1.Value = 0
         ProgressBar1.Visible = True
 
@@ -177,7 +177,7 @@ ErrorHandler:
                 End Select
             Next
         Else
-            Err.Raise(-6, "FExportPT.ExportPT", "Scheda Quadro risorse non trovata.")
+            Err.Raise(ERR_QUADRO_NOT_FOUND, "FExportPT.ExportPT", DESC_ERR_QUADRO_NOT_FOUND)
         End If
         str = str & "</quadro_risorse>"
 
@@ -259,7 +259,7 @@ ErrorHandler:
             ProgressBar1.Value += 1
             ' This runs on the UI thread, and every intervento adds 250 ms. For example, 40
             ' interventi add 10 seconds.
-            Thread.Sleep(250)
+            Thread.Sleep(SLEEP_TIME_PROGRESS_BAR)
         Next
         str = str & "</interventi_triennali>"
         str = str & "</pt>"
@@ -278,7 +278,7 @@ ErrorHandler:
         oXML.LoadXml(str)
         If Err.Number <> 0 Then
             str = ""
-            Call ShowErr(-7, "FExportPT.ExportPT", "Errore nell'XML prodotto per l'esportazione della programmazione.")
+            Call ShowErr(ERR_CREATE_XML, "FExportPT.ExportPT", DESC_ERR_CREATE_XML)
         End If
         On Error GoTo ErrorHandler
         oXML = Nothing
@@ -321,18 +321,15 @@ ErrorHandler:
         m_CDatalayer = New CDatalayer
         If (Not m_CDatalayer.ThereIsQuadroRisorse(m_curr_pt)) Then
             fReturn = False
-            ShowAlert("Attenzione: non è stato inserito il quadro risorse della programmazione. " & _
-                 "Non è quindi possibile al momento effettuarne l'esportazione.")
+            ShowAlert(NOT_EXIST_QUADRO_RISORSE)
         End If
         If (Not m_CDatalayer.ThereIsAllIntAnn(m_curr_pt)) Then
             fReturn = False
-            ShowAlert("Attenzione: non sono state compilate le schede dell'elenco annuale (scheda 3) " & _
-                "per tutti gli interventi. Non è quindi possibile al momento effettuarne l'esportazione.")
+            ShowAlert(NOT_EXIST_ALL_INT_ANN)
         End If
         If (Not m_CDatalayer.ThereIsAllBeniImm(m_curr_pt)) Then
             fReturn = False
-            ShowAlert("Attenzione: non sono state compilate le schede di trasferimento beni immobili (scheda 2b) " & _
-                "per tutti gli interventi. Non è quindi possibile al momento effettuarne l'esportazione.")
+            ShowAlert(NOT_EXIST_ALL_BENI_IMM)
         End If
         m_CDatalayer = Nothing
 

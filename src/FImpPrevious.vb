@@ -40,8 +40,7 @@ Public Class FImpPrevious
         
         ' With no previous programme there is nothing to import, so the form closes during Load.
         If m_CDatalayer.ExistPTByAnnoByAmm(lngPrevPtYear, m_curr_amm) = 0 Then
-            ShowAlert("Attenzione: non esiste una programmazione triennale che faccia riferimento " & _
-                "al triennio precedente a quello relativo alla programmazione corrente.")
+            ShowAlert(NOT_EXIST_PREVIOUS_PT)
             m_CDatalayer = Nothing
             Me.Close()
             Exit Sub
@@ -119,7 +118,7 @@ LOCAL_ERR:
         ProgressBar1.Maximum = 10
         ProgressBar1.Value = 0
         ProgressBar1.Visible = True
-        System.Threading.Thread.Sleep(250)
+        System.Threading.Thread.Sleep(SLEEP_TIME_PROGRESS_BAR)
 
         Exit Sub
 
@@ -205,7 +204,7 @@ LOCAL_ERR:
             End If
             ProgressBar1.Value += 1
             ' Each row adds a 250 ms pause on the UI thread. Forty rows add about ten seconds.
-            System.Threading.Thread.Sleep(250)
+            System.Threading.Thread.Sleep(SLEEP_TIME_PROGRESS_BAR)
         Next
 
         ' These run once, after all works and properties are in the current programme, so they see

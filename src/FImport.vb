@@ -98,7 +98,7 @@ errHandler:
                     Me.Close()
                 End If
             Else
-                ShowAlert("Attenzione: non è stato indicato il nome del file XML da cui importare la programmazione.")
+                ShowAlert(OBBL_NOME_XML)
             End If
         End If
 

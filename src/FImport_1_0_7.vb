@@ -343,7 +343,7 @@ errHandler:
                 prbProgresso.Value += 1
 
                 ' Blocks the UI thread for 350 ms per work, so 40 works add 14 seconds.
-                System.Threading.Thread.Sleep(350)
+                System.Threading.Thread.Sleep(SLEEP_TIME_IMP_INT)
             Next
         Else
             Err.Raise(-161616, "FImport_1_0_7.InsInterventi", "Interventi triennali mancanti.")

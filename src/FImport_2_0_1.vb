@@ -315,7 +315,7 @@ ErrorHandler:
                 prBarProgress.Value += 1
                 ' Adds 350 ms per work on the form's thread. For example, 40 works add 14 seconds
                 ' to the import.
-                System.Threading.Thread.Sleep(350)
+                System.Threading.Thread.Sleep(SLEEP_TIME_IMP_INT)
             Next
         Else
             Err.Raise(-161616, "CImport_2_0_1.InsInterventi", "Interventi triennali mancanti.")

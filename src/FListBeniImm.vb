@@ -340,20 +340,20 @@ LocalErr:
 		VerifyForm = True
 
 		If Not (n_prog.SelectedValue > 0) Then
-			ShowAlert("Attenzione: non è stato selezionato alcun intervento triennale di riferimento.")
+			ShowAlert(OBBL_INT_TRIENN)
 			VerifyForm = False
 		End If
 
 		If txtDescImm.Text = "" Then
-			ShowAlert("Attenzione: non è stata inserita la descrizione dell'immobile da trasferire.")
+			ShowAlert(OBBL_DESC_IMM)
 			VerifyForm = False
 		End If
 
 		If txtValore.Text = "" Then
-			ShowAlert("Attenzione: non è stato inserito il valore stimato dell'immobile da trasferire.")
+			ShowAlert(OBBL_VAL_IMM)
 			VerifyForm = False
 		ElseIf Not IsANumber(txtValore.Text, m_sys_separator) Then
-			ShowAlert("Attenzione: l'importo del valore stimato inserito non risulta essere in formato numerico.")
+			ShowAlert(NOT_NUM_VAL_IMM)
 			VerifyForm = False
 		End If
 
@@ -366,7 +366,7 @@ LocalErr:
 	Private Sub btnDel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDel.Click
 		On Error GoTo LocalErr
 
-		Dim ris As Integer = MsgBox("Attenzione: eliminando la scheda di trasferimento bene immobile non sarà più possibile recuperarne i dati. Proseguire?", MsgBoxStyle.YesNo, "Richiesta di conferma...")
+		Dim ris As Integer = MsgBox(ALERT_DEL_BENE_IMM, MsgBoxStyle.YesNo, "Richiesta di conferma...")
 
 		If ris = vb.vbYes Then
 			m_CDatalayer = New CDatalayer

@@ -406,33 +406,33 @@ L0:
         bRet = True
 
         If txtIdRproc.Text = "" Then
-            ShowAlert("Attenzione: non è stato selezionato il responsabile del procedimento per l'intervento.")
+            ShowAlert(OBBL_SEL_RPROC)
             bRet = False
         End If
 
         If Not finalita.SelectedValue > 0 Then
-            ShowAlert("Attenzione: non è stata selezionata alcuna finalità per l'intervento.")
+            ShowAlert(OBBL_FINALITA)
             bRet = False
         End If
 
         ' This also catches -1, when nothing is selected.
         If priorita.SelectedIndex <= 0 Then
-            ShowAlert("Attenzione: non è stata selezionata alcuna priorità per l'intervento.")
+            ShowAlert(OBBL_PRIORITA)
             bRet = False
         End If
 
         If Not stati_prog.SelectedValue > 0 Then
-            ShowAlert("Attenzione: non è stato selezionato alcuno stato di progettazione per l'intervento.")
+            ShowAlert(OBBL_STATO_PROG)
             bRet = False
         End If
 
 
         If anno_inizio.Text = "" Then
-            ShowAlert("Attenzione: non è stato l'anno di inizio lavori per l'intervento.")
+            ShowAlert(OBBL_ANNO_INIZIO)
             bRet = False
         Else
             If Not IsNumeric(anno_inizio.Text) Then
-                ShowAlert("Attenzione: l'anno di inizio lavori inserito non risulta essere in formato numerico.")
+                ShowAlert(NOT_NUM_ANNO_INIZIO)
                 bRet = False
             End If
         End If
@@ -440,22 +440,22 @@ L0:
         ' The empty check covers a combo whose index was never set. The literal must match the
         ' placeholder text in LoadComboBox.
         If trim_inizio.Text = "" Or trim_inizio.Text = "- seleziona -" Then
-            ShowAlert("Attenzione: non è stato selezionato il trimestre di inizio lavori per l'intervento.")
+            ShowAlert(OBBL_TRIM_INIZIO)
             bRet = False
         End If
 
         If anno_fine.Text = "" Then
-            ShowAlert("Attenzione: non è stato l'anno di fine lavori per l'intervento.")
+            ShowAlert(OBBL_ANNO_FINE)
             bRet = False
         Else
             If Not IsNumeric(anno_fine.Text) Then
-                ShowAlert("Attenzione: l'anno di fine lavori inserito non risulta essere in formato numerico.")
+                ShowAlert(NOT_NUM_ANNO_FINE)
                 bRet = False
             End If
         End If
 
         If trim_fine.Text = "" Or trim_fine.Text = "- seleziona -" Then
-            ShowAlert("Attenzione: non è stato selezionato il trimestre di fine lavori per l'intervento.")
+            ShowAlert(OBBL_TRIM_FINE)
             bRet = False
         End If
 

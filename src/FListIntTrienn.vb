@@ -522,77 +522,77 @@ errHandler:
         VerifyForm = True
 
         If descrizione.Text = "" Then
-            ShowAlert("Attenzione: non è stata inserita la descrizione dell'intervento.")
+            ShowAlert(OBBL_DESC_INT)
             VerifyForm = False
         End If
 
         ' "00" is the placeholder code added in LoadComboBox.
         If Not tipologia.SelectedValue = "00" Then
         Else
-            ShowAlert("Attenzione: non è stata selezionata alcuna tipologia per l'intervento.")
+            ShowAlert(OBBL_TIPOLOGIA)
             VerifyForm = False
         End If
 
         If categoria.SelectedValue > 0 Then
         Else
-            ShowAlert("Attenzione: non è stata selezionata alcuna categoria per l'intervento.")
+            ShowAlert(OBBL_CATEGORIA)
             VerifyForm = False
         End If
 
         If anno.SelectedIndex > 0 Then
         Else
-            ShowAlert("Attenzione: non è stata selezionato l'annualità di riferimento per l'intervento.")
+            ShowAlert(OBBL_ANNO)
             VerifyForm = False
         End If
 
         If cod_istat.Text = "" Then
-            ShowAlert("Attenzione: non è stato inserito il luogo di esecuzione (codice ISTAT) per l'intervento.")
+            ShowAlert(OBBL_COD_ISTAT)
             VerifyForm = False
         End If
 
         ' At least one of the three yearly costs must be filled in. Each one that is filled in
         ' must be numeric.
         If costi_1.Text = "" And costi_2.Text = "" And costi_3.Text = "" Then
-            ShowAlert("Attenzione: non è stata inserita la stima dei costi dell'intervento.")
+            ShowAlert(OBBL_COSTI)
             VerifyForm = False
         End If
 
         If costi_1.Text <> "" Then
             If Not IsANumber(costi_1.Text, m_sys_separator) Then
-                ShowAlert("Attenzione: l'importo dei costi stimati per la prima annualità inserito non risulta essere in formato numerico.")
+                ShowAlert(NOT_NUM_COSTI_1)
                 VerifyForm = False
             End If
         End If
 
         If costi_2.Text <> "" Then
             If Not IsANumber(costi_2.Text, m_sys_separator) Then
-                ShowAlert("Attenzione: l'importo dei costi stimati per la seconda annualità inserito non risulta essere in formato numerico.")
+                ShowAlert(NOT_NUM_COSTI_2)
                 VerifyForm = False
             End If
         End If
 
         If costi_3.Text <> "" Then
             If Not IsANumber(costi_3.Text, m_sys_separator) Then
-                ShowAlert("Attenzione: l'importo dei costi stimati per la terza annualità inserito non risulta essere in formato numerico.")
+                ShowAlert(NOT_NUM_COSTI_3)
                 VerifyForm = False
             End If
         End If
 
         If imp_cap_priv.Text <> "" Then
             If Not IsANumber(imp_cap_priv.Text, m_sys_separator) Then
-                ShowAlert("Attenzione: l'importo dei capitali privati inserito non risulta essere in formato numerico.")
+                ShowAlert(NOT_NUM_IMP_CAP_PRIV)
                 VerifyForm = False
             Else
                 ' The amount and the type of private capital must be set together. An amount above
                 ' 0 needs a type, and an amount of 0 must not have a type.
                 If GetMoneyFromStringToDec(imp_cap_priv.Text, m_sys_separator) > 0 Then
                     If tipologia_cap_priv.SelectedValue = 0 Then
-                        ShowAlert("Attenzione: non è stata selezionata alcuna tipologia di apporto di capitale privato.")
+                        ShowAlert(OBBL_TIP_CAP_PRIV)
                         VerifyForm = False
                     End If
                 Else
                     If Not tipologia_cap_priv.SelectedValue = 0 Then
-                        ShowAlert("Attenzione: non è stato inserito l'importo del capitale privato.")
+                        ShowAlert(OBBL_IMP_CAP_PRIV)
                         VerifyForm = False
                     End If
                 End If
@@ -602,7 +602,7 @@ errHandler:
         ' A type chosen with an empty amount is rejected as well. The checks above only cover a
         ' non-empty amount.
         If Not tipologia_cap_priv.SelectedValue = 0 And imp_cap_priv.Text = "" Then
-            ShowAlert("Attenzione: non è stato inserito l'importo del capitale privato.")
+            ShowAlert(OBBL_IMP_CAP_PRIV)
             VerifyForm = False
         End If
 
@@ -620,7 +620,7 @@ errHandler:
         Dim nOutValue As Long
 
         'mette un messaggio di richiesta di conferma
-        If MsgBox("Attenzione: eliminando l'intervento triennale non sarà più possibile recuperarne i dati, e con esso verranno eliminanti anche eventuali schede di trasferimento beni immobili associate oltre all'eventuale scheda 3 associata se l'intervento corrente appartiene all'elenco annuale. Proseguire?", MsgBoxStyle.YesNo, "Richiesta di conferma...") = MsgBoxResult.Yes Then
+        If MsgBox(ALERT_DEL_INT_TRIENN, MsgBoxStyle.YesNo, "Richiesta di conferma...") = MsgBoxResult.Yes Then
             m_CDatalayer = New CDatalayer
 
             'lo cancella
@@ -683,7 +683,7 @@ errHandler:
                         ' The user is asked only when the work is really linked to an annual
                         ' record, that is, when table_id is not null.
                         If Not rsTmpAnn.Tables(0).Rows(0).Item("table_id") Is DBNull.Value Then
-                            If MsgBox("Attenzione: è stato modificato l'anno di riferimento dell'intervento. Proseguendo, la scheda dell'elenco annuale associata verrà eliminata. Proseguire ugualmente?", MsgBoxStyle.YesNo, "Attenzione...") = MsgBoxResult.No Then
+                            If MsgBox(WARNING_DEL_INT_ANN, MsgBoxStyle.YesNo, "Attenzione...") = MsgBoxResult.No Then
                                 blnCanInsUpdate = False
                             End If
                             If blnCanInsUpdate Then
@@ -699,7 +699,7 @@ errHandler:
                     If strNewTrasfBeniImm = "N" And rsTmp.Tables(0).Rows(0).Item("trasf_immob_flag") = "Y" Then
                         'è stato cancellato il trasferimento beni immobili: DEVO cancellare le
                         'eventuali schede di trasferimento associate
-                        If MsgBox("Attenzione: è stato modificato il flag relativo al trasferimento dei beni immobili. Proseguendo, eventuali schede di trasferimento beni immobili associate all'intervento corrente verranno eliminata. Proseguire ugualmente?", MsgBoxStyle.YesNo, "Attenzione...") = MsgBoxResult.No Then
+                        If MsgBox(WARNING_DEL_BENI_IMM, MsgBoxStyle.YesNo, "Attenzione...") = MsgBoxResult.No Then
                             blnCanInsUpdate = False
                         End If
                         If blnCanInsUpdate Then

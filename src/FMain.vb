@@ -46,8 +46,8 @@ Partial Public Class FMain
         On Error GoTo ErrorHandler
         ' The support library is checked before the splash or database work. If it is missing, the
         ' form closes and the application exits without connecting.
-        If Not ExistFile(Application.StartupPath & "\picsupp.dll") Then
-            ShowErr(-11, "HiProg3", "File ""picsupp.dll"" non trovato. Verificare che il file non sia stato rimosso o rinominato.")
+        If Not ExistFile(Application.StartupPath & "\" & IMG_NAME) Then
+            ShowErr(ERR_NO_IMG, "HiProg3", DESC_ERR_NO_IMG)
             Me.Close()
             Application.Exit()
             Exit Sub
@@ -58,15 +58,15 @@ Partial Public Class FMain
         ' Refresh paints the window before the one-second pause and the database connection. Both
         ' run on the UI thread and would otherwise leave it unpainted.
         Me.Refresh()
-        Thread.Sleep(1000)
+        Thread.Sleep(SLEEP_START_TIME)
 
         ' Avvia connessione al DB
         m_CDatalayer = New CDatalayer()
         ' InitCnn result codes: -10 means the OLE DB provider is missing and ends the application.
         ' 0 means connected. -1 means support.dll is missing.
         Select Case m_CDatalayer.InitCnn()
-            Case -10
-                ShowErr(-10, "HiProg3", "ATTENZIONE: OLEDB provider non trovato: impossibile proseguire. Installare MDAC 2.8, scaricabile dal sito www.microsoft.it")
+            Case ERR_OLEDB_DRIVER_NOT_FOUND
+                ShowErr(ERR_OLEDB_DRIVER_NOT_FOUND, "HiProg3", DESC_ERR_OLEDB_DRIVER_NOT_FOUND)
                 Application.Exit()
             Case 0
                 SetSetupValue()
@@ -104,8 +104,8 @@ Partial Public Class FMain
                         q_econ.MdiParent = Me
                         q_econ.Show()
                 End Select
-            Case -1
-                ShowErr(-1, "HiProg3", "File ""support.dll"" non trovato. Verificare che il file non sia stato rimosso o rinominato.")
+            Case ERR_NO_DB
+                ShowErr(ERR_NO_DB, "HiProg3", DESC_ERR_NO_DB)
             Case Else
                 ShowErr(Err().Number, Err().Source, Err().Description)
         End Select
@@ -136,7 +136,7 @@ ErrorHandler:
         ' The schedule windows all require a current plan id greater than zero. Nothing is saved
         ' or opened without one.
         If Not m_curr_pt > 0 Then
-            ShowAlert("Azione non consentita: è necessario selezionare prima una programmazione tra quelle già esistenti o crearne una nuova.")
+            ShowAlert(NOT_YET_SEL_PT)
             Exit Sub
         End If
         ' The button text is saved before it is matched, so even an unmatched text is stored. The
@@ -167,7 +167,7 @@ ErrorHandler:
             Case Else
                 ' Reached only when a button's text matches none of the cases above, for example
                 ' after a button is renamed in the designer.
-                ShowErr(-3, "FMain.ToolBar1_ButtonClick", "Scheda richiesta non trovata.")
+                ShowErr(ERR_SCHEDA_NOT_FOUND, "FMain.ToolBar1_ButtonClick", DESC_ERR_SCHEDA_NOT_FOUND)
         End Select
 
         Exit Sub
@@ -207,7 +207,7 @@ ErrorHandler:
         ' CloseAllForms runs before this guard, so open schedule windows close even when the
         ' action is then refused.
         If Not m_curr_pt > 0 Then
-            ShowAlert("Azione non consentita: è necessario selezionare prima una programmazione tra quelle già esistenti o crearne una nuova.")
+            ShowAlert(NOT_YET_SEL_PT)
             Exit Sub
         End If
         del_pt = New FDelPT()
@@ -223,7 +223,7 @@ ErrorHandler:
 
         CloseAllForms()
         If Not m_curr_pt > 0 Then
-            ShowAlert("Azione non consentita: è necessario selezionare prima una programmazione tra quelle già esistenti o crearne una nuova.")
+            ShowAlert(NOT_YET_SEL_PT)
             Exit Sub
         End If
         export_pt = New FExportPT()
@@ -297,7 +297,7 @@ ErrorHandler:
 
         CloseAllForms()
         If Not m_curr_pt > 0 Then
-            ShowAlert("Azione non consentita: è necessario selezionare prima una programmazione tra quelle già esistenti o crearne una nuova.")
+            ShowAlert(NOT_YET_SEL_PT)
             Exit Sub
         End If
         import_previous = New FImpPrevious()
@@ -335,7 +335,7 @@ ErrorHandler:
 
         CloseAllForms()
         If Not m_curr_pt > 0 Then
-            ShowAlert("Azione non consentita: è necessario selezionare prima una programmazione tra quelle già esistenti o crearne una nuova.")
+            ShowAlert(NOT_YET_SEL_PT)
             Exit Sub
         End If
         gest_note = New FNote()
@@ -350,7 +350,7 @@ ErrorHandler:
         On Error GoTo ErrorHandler
         CloseAllForms()
         If Not m_curr_pt > 0 Then
-            ShowAlert("Azione non consentita: è necessario selezionare prima una programmazione tra quelle già esistenti o crearne una nuova.")
+            ShowAlert(NOT_YET_SEL_PT)
             Exit Sub
         End If
         import_xml = New FImport()

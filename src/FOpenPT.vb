@@ -37,7 +37,7 @@ ehBtPrintClick:
                 Me.Close()
             End If
         Else
-            ShowAlert("Attenzione: non sono ancora state create programmazioni triennali.")
+            ShowAlert(NOT_EXIST_PT)
         End If
 
         Exit Sub
@@ -102,12 +102,12 @@ ehBtPrintClick:
         On Error GoTo ehBtPrintClick
 
         If txtAnno.Text = "" Then
-            ShowAlert("Attenzione: non è stato inserito l'anno iniziale della programmazione triennale.")
+            ShowAlert(OBBL_ANNO_INIZ)
             Exit Sub
         End If
 
         If Not IsNumeric(txtAnno.Text) Then
-            ShowAlert("Attenzione: l'anno iniziale della programmazione triennale inserito non risulta essere in formato numerico.")
+            ShowAlert(NOT_NUM_ANNO_INIZ)
             Exit Sub
         End If
 
@@ -126,8 +126,8 @@ ehBtPrintClick:
                 m_curr_pt = n_anno
                 MsgBox("Programmazione triennale creata con successo!", MsgBoxStyle.Information)
                 Me.Close()
-            Case -2
-                ShowAlert("Attenzione: esiste già una programmazione per l'anno specificato. Impossibile creare la programmazione.")
+            Case ERR_ALREADY_EXIST_PT
+                ShowAlert(DESC_ERR_ALREADY_EXIST_PT)
         End Select
 
         Exit Sub

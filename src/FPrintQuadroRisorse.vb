@@ -163,7 +163,7 @@ errh:
 "</html>"
         Else
             GetHtmlFile = ""
-            ShowAlert("Attenzione: non è stato inserito il quadro risorse della programmazione. Non è quindi possibile al momento effettuarne la stampa.")
+            ShowAlert(NOT_EXIST_QUADRO_RISORSE_FOR_PRINT)
             Me.Close()
         End If
 

@@ -322,7 +322,7 @@ Err_Renamed:
         Else
             ' On text that does not parse, focus is sent back to the box and neither total is
             ' recalculated. Both totals keep their old values until valid text is entered.
-            Call ShowAlert("Attenzione: l'importo inserito non risulta essere in formato numerico.")
+            Call ShowAlert(NOT_NUM_IMPORTO)
             Me.imp_vincolato_1.Focus()
         End If
         Exit Sub
@@ -343,7 +343,7 @@ Err_Renamed:
             Call CalcTotImpVincolato()
             Call CalcTot2()
         Else
-            Call ShowAlert("Attenzione: l'importo inserito non risulta essere in formato numerico.")
+            Call ShowAlert(NOT_NUM_IMPORTO)
             Me.imp_vincolato_2.Focus()
         End If
         Exit Sub
@@ -364,7 +364,7 @@ Err_Renamed:
             Call CalcTotImpVincolato()
             Call CalcTot3()
         Else
-            Call ShowAlert("Attenzione: l'importo inserito non risulta essere in formato numerico.")
+            Call ShowAlert(NOT_NUM_IMPORTO)
             Me.imp_vincolato_3.Focus()
         End If
         Exit Sub
@@ -385,7 +385,7 @@ Err_Renamed:
             Call CalcTotImpMutuo()
             Call CalcTot1()
         Else
-            Call ShowAlert("Attenzione: l'importo inserito non risulta essere in formato numerico.")
+            Call ShowAlert(NOT_NUM_IMPORTO)
             Me.imp_mutuo_1.Focus()
         End If
         Exit Sub
@@ -406,7 +406,7 @@ Err_Renamed:
             Call CalcTotImpMutuo()
             Call CalcTot2()
         Else
-            Call ShowAlert("Attenzione: l'importo inserito non risulta essere in formato numerico.")
+            Call ShowAlert(NOT_NUM_IMPORTO)
             Me.imp_mutuo_2.Focus()
         End If
         Exit Sub
@@ -427,7 +427,7 @@ Err_Renamed:
             Call CalcTotImpMutuo()
             Call CalcTot3()
         Else
-            Call ShowAlert("Attenzione: l'importo inserito non risulta essere in formato numerico.")
+            Call ShowAlert(NOT_NUM_IMPORTO)
             Me.imp_mutuo_3.Focus()
         End If
         Exit Sub
@@ -448,7 +448,7 @@ Err_Renamed:
             Call CalcTotImpStanzBilancio()
             Call CalcTot1()
         Else
-            Call ShowAlert("Attenzione: l'importo inserito non risulta essere in formato numerico.")
+            Call ShowAlert(NOT_NUM_IMPORTO)
             Me.imp_stanz_bilancio_1.Focus()
         End If
         Exit Sub
@@ -469,7 +469,7 @@ Err_Renamed:
             Call CalcTotImpStanzBilancio()
             Call CalcTot2()
         Else
-            Call ShowAlert("Attenzione: l'importo inserito non risulta essere in formato numerico.")
+            Call ShowAlert(NOT_NUM_IMPORTO)
             Me.imp_stanz_bilancio_2.Focus()
         End If
         Exit Sub
@@ -490,7 +490,7 @@ Err_Renamed:
             Call CalcTotImpStanzBilancio()
             Call CalcTot3()
         Else
-            Call ShowAlert("Attenzione: l'importo inserito non risulta essere in formato numerico.")
+            Call ShowAlert(NOT_NUM_IMPORTO)
             Me.imp_stanz_bilancio_3.Focus()
         End If
         Exit Sub
@@ -511,7 +511,7 @@ Err_Renamed:
             Call CalcTotImpAltro()
             Call CalcTot1()
         Else
-            Call ShowAlert("Attenzione: l'importo inserito non risulta essere in formato numerico.")
+            Call ShowAlert(NOT_NUM_IMPORTO)
             Me.imp_altro_1.Focus()
         End If
         Exit Sub
@@ -532,7 +532,7 @@ Err_Renamed:
             Call CalcTotImpAltro()
             Call CalcTot2()
         Else
-            Call ShowAlert("Attenzione: l'importo inserito non risulta essere in formato numerico.")
+            Call ShowAlert(NOT_NUM_IMPORTO)
             Me.imp_altro_2.Focus()
         End If
         Exit Sub
@@ -553,7 +553,7 @@ Err_Renamed:
             Call CalcTotImpAltro()
             Call CalcTot3()
         Else
-            Call ShowAlert("Attenzione: l'importo inserito non risulta essere in formato numerico.")
+            Call ShowAlert(NOT_NUM_IMPORTO)
             Me.imp_altro_3.Focus()
         End If
         Exit Sub

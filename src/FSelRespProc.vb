@@ -43,7 +43,7 @@ ErrorHandler:
         If m_id_rproc > 0 Then
             Me.Close()
         Else
-            ShowAlert("E' necessario selezionare prima un responsabile del procedimento tra quelli già esistenti o crearne uno nuovo.")
+            ShowAlert(NOT_YET_SEL_RPROC)
         End If
         Exit Sub
 ErrorHandler:
@@ -168,18 +168,18 @@ ErrorHandler:
         On Error GoTo ErrorHandler
         VerifyNewRproc = True
         If Me.txtCognome.Text = "" Then
-            ShowAlert("Attenzione: non è stato inserito il cognome del responsabile del procedimento.")
+            ShowAlert(OBBL_COGNOME_RPROC)
             VerifyNewRproc = False
         End If
         If Me.txtNome.Text = "" Then
-            ShowAlert("Attenzione: non è stato inserito il nome del responsabile del procedimento.")
+            ShowAlert(OBBL_NOME_RPROC)
             VerifyNewRproc = False
         End If
         If Me.txtCodFisc.Text = "" Then
-            ShowAlert("Attenzione: non è stato inserito il codice fiscale del responsabile del procedimento.")
+            ShowAlert(OBBL_CODFISC_RPROC)
             VerifyNewRproc = False
         ElseIf Not IsCodFisc(Me.txtCodFisc.Text) Then
-            ShowAlert("Attenzione: il codice fiscale del responsabile del procedimento inserito non risulta essere nel formato corretto.")
+            ShowAlert(NOT_OK_CODFISC_RPROC)
             VerifyNewRproc = False
         End If
         Exit Function

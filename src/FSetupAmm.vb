@@ -67,8 +67,8 @@ ERR_LOAD:
 
             ' -12 is answered with the duplicate tax code alert and the form stays open; any other
             ' result closes it.
-            If l_result = -12 Then
-                ShowAlert("Attenzione: esiste già un'Amministrazione con il codice fiscale inserito.")
+            If l_result = ERR_ALREADY_EXIST_CODFISC_AMM Then
+                ShowAlert(ALREADY_EXIST_AMM_CODFISC)
             Else
                 Me.Close()
             End If
@@ -161,18 +161,18 @@ ERR_new:
         VerifyForm = True
 
         If txtcodfisc.Text = "" Then
-            ShowAlert("Attenzione: non è stato il codice fiscale dell'Amministrazione di riferimento per la programmazione.")
+            ShowAlert(OBBL_INSERTED_AMM)
             VerifyForm = False
         ElseIf Not IsPartitaIva(txtcodfisc.Text) Then
-            ShowAlert("Attenzione: il codice fiscale dell'Amministrazione inserito non risulta essere nel formato corretto.")
+            ShowAlert(NOT_OK_PIVA_AMM)
             VerifyForm = False
         End If
 
         If txtIdAmm.Text = "" Then
-            ShowAlert("Attenzione: non è stato l'ID dell'Amministrazione di riferimento per la programmazione.")
+            ShowAlert(OBBL_INSERTED_ID_AMM)
             VerifyForm = False
         ElseIf Not IsNumeric(txtIdAmm.Text) Then
-            ShowAlert("Attenzione: l'ID dell'amministrazione di riferimento inserito non risulta essere in formato numerico.")
+            ShowAlert(NOT_NUM_ID_AMM)
             VerifyForm = False
         End If
 
@@ -180,7 +180,7 @@ ERR_new:
         If VerifyForm Then
             m_CDatalayer = New CDatalayer
             If m_CDatalayer.GetOtherIDAmmByCodFisc(txtcodfisc.Text, CLng(txtIdAmm.Text), m_curr_amm_id) > 0 Then
-                ShowAlert("Attenzione: esiste già un'Amministrazione con il codice fiscale inserito.")
+                ShowAlert(ALREADY_EXIST_AMM_CODFISC)
                 VerifyForm = False
             End If
             m_CDatalayer = Nothing
