@@ -537,7 +537,7 @@ LocalError:
 
     ' The stored total is always the sum of the three yearly costs, e.g. 100 + 50 + 0 = 150; no
     ' total is taken from the caller.
-    costo_stimato_tot = CDec(costo_stimato_1) + CDec(costo_stimato_2) + CDec(costo_stimato_3)
+    costo_stimato_tot = costo_stimato_1 + costo_stimato_2 + costo_stimato_3
 
     ' n_progressivo 0 means a new intervention; any other value selects the row to update.
     If n_progressivo = 0 Then

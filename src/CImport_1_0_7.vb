@@ -245,34 +245,34 @@ ErrExit:
                     lngPTID, _
                     0, _
                     lngNProgressivo, _
-                    CType(oXn1.SelectSingleNode("./cod_interv_amm").InnerText, String), _
-                    CType(oXn1.SelectSingleNode("./anno_intervento").InnerText, String), _
-                    CType(oXn1.SelectSingleNode("./localizzazione_cod_istat").InnerText, String), _
-                    CType(oXn1.SelectSingleNode("./descrizione_interv").InnerText, String), _
+                    oXn1.SelectSingleNode("./cod_interv_amm").InnerText, _
+                    oXn1.SelectSingleNode("./anno_intervento").InnerText, _
+                    oXn1.SelectSingleNode("./localizzazione_cod_istat").InnerText, _
+                    oXn1.SelectSingleNode("./descrizione_interv").InnerText, _
                     CType(oXn1.SelectSingleNode("./tipo_opera").InnerText, Long), _
                     CType(oXn1.SelectSingleNode("./id_categoria").InnerText, Long), _
                     GetMoneyFromStringToDec(oXn1.SelectSingleNode("./costo_stimato").InnerText, strSysDecSep), _
-                    CType(oXn1.SelectSingleNode("./trasf_immob_flag").InnerText, String), _
+                    oXn1.SelectSingleNode("./trasf_immob_flag").InnerText, _
                     CType(oXn1.SelectSingleNode("./tipo_apporto_capitale").InnerText, Long), _
                     GetMoneyFromStringToDec(oXn1.SelectSingleNode("./imp_capitale_privato").InnerText, strSysDecSep))
 
                 ' Only the first intervento_annuale is read. The responsible official is saved
                 ' first because its id is a parameter of InsIntAnnuale.
                 If oXn1.SelectNodes("./intervento_annuale").Count > 0 Then
-                    xId_rproc = m_objDatalayer.InsRproc(oXn1.SelectSingleNode("./intervento_annuale/cf_rproc").InnerText, CType(oXn1.SelectSingleNode("./intervento_annuale/nome_rproc").InnerText, String), CType(oXn1.SelectSingleNode("./intervento_annuale/cognome_rproc").InnerText, String))
+                    xId_rproc = m_objDatalayer.InsRproc(oXn1.SelectSingleNode("./intervento_annuale/cf_rproc").InnerText, oXn1.SelectSingleNode("./intervento_annuale/nome_rproc").InnerText, oXn1.SelectSingleNode("./intervento_annuale/cognome_rproc").InnerText)
 
                     lngIntAId = InsIntAnnuale( _
                         lngPTID, _
                         lngNProgressivo, _
-                        CType(oXn1.SelectSingleNode("./intervento_annuale/conf_urbanistica").InnerText, String), _
-                        CType(oXn1.SelectSingleNode("./intervento_annuale/conf_ambientale").InnerText, String), _
+                        oXn1.SelectSingleNode("./intervento_annuale/conf_urbanistica").InnerText, _
+                        oXn1.SelectSingleNode("./intervento_annuale/conf_ambientale").InnerText, _
                         CType(oXn1.SelectSingleNode("./intervento_annuale/stato_progettazione").InnerText, Long), _
                         CType(oXn1.SelectSingleNode("./intervento_annuale/finalita").InnerText, Long), _
                         CType(oXn1.SelectSingleNode("./intervento_annuale/priorita").InnerText, Long), _
-                        CType(oXn1.SelectSingleNode("./intervento_annuale/trim_inizio_lav").InnerText, String), _
-                        CType(oXn1.SelectSingleNode("./intervento_annuale/anno_inizio_lav").InnerText, String), _
-                        CType(oXn1.SelectSingleNode("./intervento_annuale/trim_fine_lav").InnerText, String), _
-                        CType(oXn1.SelectSingleNode("./intervento_annuale/anno_fine_lav").InnerText, String), _
+                        oXn1.SelectSingleNode("./intervento_annuale/trim_inizio_lav").InnerText, _
+                        oXn1.SelectSingleNode("./intervento_annuale/anno_inizio_lav").InnerText, _
+                        oXn1.SelectSingleNode("./intervento_annuale/trim_fine_lav").InnerText, _
+                        oXn1.SelectSingleNode("./intervento_annuale/anno_fine_lav").InnerText, _
                         xId_rproc)
                 End If
 
@@ -285,11 +285,11 @@ ErrExit:
                             0, _
                             lngPTID, _
                             lngNProgressivo, _
-                            CType(oXn2.SelectSingleNode("./desc_immobile").InnerText, String), _
-                            CType(oXn2.SelectSingleNode("./piena_proprieta").InnerText, String), _
-                            CType(oXn2.SelectSingleNode("./solo_superficie").InnerText, String), _
+                            oXn2.SelectSingleNode("./desc_immobile").InnerText, _
+                            oXn2.SelectSingleNode("./piena_proprieta").InnerText, _
+                            oXn2.SelectSingleNode("./solo_superficie").InnerText, _
                             GetMoneyFromStringToDec(oXn2.SelectSingleNode("./valore_stimato").InnerText, strSysDecSep), _
-                            CType(oXn2.SelectSingleNode("./annualita").InnerText, String))
+                            oXn2.SelectSingleNode("./annualita").InnerText)
                     Next
                 End If
                 ' Adds 350 ms per work. For example, a file with 100 works waits at least 35

@@ -164,29 +164,29 @@ LOCAL_ERR:
             ' Only works whose year is the current programme's start year or later are copied.
             ' With a current start year N, a work of year N or N+1 is imported and a work of year
             ' N-1 is skipped.
-            If dsInt.Tables(0).Rows(CInt(i)).Item("anno_intervento") >= lngCurrYear Then
+            If dsInt.Tables(0).Rows(i).Item("anno_intervento") >= lngCurrYear Then
                 '----------------------------- Importa lista interventi triennali
                 lngAck = m_CDatalayer.InsModIntTrienn(lngCurrPtID, _
                                                         0, _
-                dsInt.Tables(0).Rows(CInt(i)).Item("cod_interv_amm"), _
-                dsInt.Tables(0).Rows(CInt(i)).Item("anno_intervento"), _
-                dsInt.Tables(0).Rows(CInt(i)).Item("localizzazione_cod_istat"), _
-                dsInt.Tables(0).Rows(CInt(i)).Item("descrizione_interv"), _
-                dsInt.Tables(0).Rows(CInt(i)).Item("tipo_opera"), _
-                dsInt.Tables(0).Rows(CInt(i)).Item("id_categoria"), _
-                dsInt.Tables(0).Rows(CInt(i)).Item("piu_annualita"), _
-                dsInt.Tables(0).Rows(CInt(i)).Item("costo_stimato_2"), _
-                dsInt.Tables(0).Rows(CInt(i)).Item("costo_stimato_3"), _
+                dsInt.Tables(0).Rows(i).Item("cod_interv_amm"), _
+                dsInt.Tables(0).Rows(i).Item("anno_intervento"), _
+                dsInt.Tables(0).Rows(i).Item("localizzazione_cod_istat"), _
+                dsInt.Tables(0).Rows(i).Item("descrizione_interv"), _
+                dsInt.Tables(0).Rows(i).Item("tipo_opera"), _
+                dsInt.Tables(0).Rows(i).Item("id_categoria"), _
+                dsInt.Tables(0).Rows(i).Item("piu_annualita"), _
+                dsInt.Tables(0).Rows(i).Item("costo_stimato_2"), _
+                dsInt.Tables(0).Rows(i).Item("costo_stimato_3"), _
                 0D, _
-                dsInt.Tables(0).Rows(CInt(i)).Item("trasf_immob_flag"), _
-                dsInt.Tables(0).Rows(CInt(i)).Item("tipo_apporto_capitale"), _
-                dsInt.Tables(0).Rows(CInt(i)).Item("imp_capitale_privato"), _
-                dsInt.Tables(0).Rows(CInt(i)).Item("has_int_annuale"))
+                dsInt.Tables(0).Rows(i).Item("trasf_immob_flag"), _
+                dsInt.Tables(0).Rows(i).Item("tipo_apporto_capitale"), _
+                dsInt.Tables(0).Rows(i).Item("imp_capitale_privato"), _
+                dsInt.Tables(0).Rows(i).Item("has_int_annuale"))
                 '----------------------------- Importa beni immobili eventuali
                 If lngAck = 0 Then
                     ' A work's properties are looked up by the table_id of the old row. They are
                     ' copied only when inserting the work returned 0.
-                    dsBeneImm = m_CDatalayer.GetExportBeniImm(CLng(dsInt.Tables(0).Rows(CInt(i)).Item("table_id")))
+                    dsBeneImm = m_CDatalayer.GetExportBeniImm(CLng(dsInt.Tables(0).Rows(i).Item("table_id")))
                     For j = 0 To dsBeneImm.Tables(0).Rows.Count - 1
                         ' GetMaxProgressivo is called again for each property, so each insert sees
                         ' the value left by the one before it. Reading it once before the loop
@@ -194,11 +194,11 @@ LOCAL_ERR:
                         lngAck = m_CDatalayer.InsModBeneImm(lngCurrPtID, _
                                             m_CDatalayer.GetMaxProgressivo(lngCurrPtID), _
                                             0, _
-                                            dsBeneImm.Tables(0).Rows(CInt(j)).Item("desc_immobile"), _
-                                            dsBeneImm.Tables(0).Rows(CInt(j)).Item("piena_proprieta"), _
-                                            dsBeneImm.Tables(0).Rows(CInt(j)).Item("solo_superficie"), _
-                                            dsBeneImm.Tables(0).Rows(CInt(j)).Item("valore_stimato"), _
-                                            dsBeneImm.Tables(0).Rows(CInt(j)).Item("annualita"))
+                                            dsBeneImm.Tables(0).Rows(j).Item("desc_immobile"), _
+                                            dsBeneImm.Tables(0).Rows(j).Item("piena_proprieta"), _
+                                            dsBeneImm.Tables(0).Rows(j).Item("solo_superficie"), _
+                                            dsBeneImm.Tables(0).Rows(j).Item("valore_stimato"), _
+                                            dsBeneImm.Tables(0).Rows(j).Item("annualita"))
                     Next
                 End If
             End If
