@@ -23,19 +23,19 @@ Partial Public Class FListIntAnn
     End Sub
 
     Private Sub FListIntAnn_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        On Error GoTo L0
+        On Error GoTo errHandler
         ' The combos must be loaded first. RefreshListIntAnn selects a row, which runs FillForm,
         ' and FillForm sets SelectedValue and SelectedIndex on these combos.
         LoadComboBox()
         RefreshListIntAnn()
 
         Exit Sub
-L0:
+errHandler:
         ShowErr(Err.Number, "FListIntAnn.FListIntAnn_Load", Err.Description)
     End Sub
 
     Private Sub RefreshListIntAnn()
-        On Error GoTo L0
+        On Error GoTo errHandler
         Dim rec1 As DataSet
         m_CDatalayer = New CDatalayer
         rec1 = m_CDatalayer.GetListIntAnn(m_curr_pt)
@@ -101,12 +101,12 @@ L0:
 
         rec1 = Nothing
         Exit Sub
-L0:
+errHandler:
         ShowErr(Err.Number, "FListIntAnn.RefreshListIntAnn", Err.Description)
     End Sub
 
     Private Sub LoadComboBox()
-        On Error GoTo L0
+        On Error GoTo errHandler
         Dim rec1, rec2 As DataSet
         Dim r(1) As Object
 
@@ -158,7 +158,7 @@ L0:
         Me.trim_fine.SelectedIndex = 0
         m_CDatalayer = Nothing
         Exit Sub
-L0:
+errHandler:
         ShowErr(Err.Number, "FListIntAnn.LoadComboBox", Err.Description)
     End Sub
 
@@ -190,7 +190,7 @@ L0:
     ''' shown; any other count leaves the form empty.
     ''' </summary>
     Private Sub FillForm()
-        On Error GoTo L0
+        On Error GoTo errHandler
         Dim rec1 As DataSet
         m_CDatalayer = New CDatalayer
         rec1 = m_CDatalayer.GetIntAnn(m_curr_int_trienn)
@@ -293,12 +293,12 @@ L0:
 
         rec1 = Nothing
         Exit Sub
-L0:
+errHandler:
         ShowErr(Err.Number, "FListIntAnn.FillForm", Err.Description)
     End Sub
 
     Private Sub EnableForm()
-        On Error GoTo L0
+        On Error GoTo errHandler
 
         Me.gb_oggetto.Enabled = True
         Me.gb_resp_proc.Enabled = True
@@ -310,12 +310,12 @@ L0:
         Me.gb_tempi.Enabled = True
         Me.btnMod.Enabled = True
         Exit Sub
-L0:
+errHandler:
         ShowErr(Err.Number, "FListIntAnn.EnableForm", Err.Description)
     End Sub
 
     Private Sub DisableForm()
-        On Error GoTo L0
+        On Error GoTo errHandler
 
         Me.gb_oggetto.Enabled = False
         Me.gb_resp_proc.Enabled = False
@@ -327,12 +327,12 @@ L0:
         Me.gb_tempi.Enabled = False
         Me.btnMod.Enabled = False
         Exit Sub
-L0:
+errHandler:
         ShowErr(Err.Number, "FListIntAnn.DisableForm", Err.Description)
     End Sub
 
     Private Sub EmptyForm()
-        On Error GoTo L0
+        On Error GoTo errHandler
         descrizione.Text = ""
         n_prog.Text = ""
         cod_interv_amm.Text = ""
@@ -358,12 +358,12 @@ L0:
         anno_fine.Text = ""
         trim_fine.SelectedIndex = 0
         Exit Sub
-L0:
+errHandler:
         ShowErr(Err.Number, "FListIntAnn.EmptyForm", Err.Description)
     End Sub
 
     Private Sub btnMod_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnMod.Click
-        On Error GoTo L0
+        On Error GoTo errHandler
         ' VerifyForm shows one alert for each failing field instead of stopping at the first
         ' failure.
         If Me.VerifyForm Then
@@ -396,12 +396,12 @@ L0:
             End If
         End If
         Exit Sub
-L0:
+errHandler:
         ShowErr(Err.Number, "FListIntAnn.btnMod_Click", Err.Description)
     End Sub
 
     Private Function VerifyForm() As Boolean
-        On Error GoTo L0
+        On Error GoTo errHandler
         Dim bRet As Boolean
         bRet = True
 
@@ -460,27 +460,27 @@ L0:
         End If
 
         Return bRet
-L0:
+errHandler:
         ShowErr(Err.Number, "FListIntAnn.VerifyForm", Err.Description)
         Return False
     End Function
 
     Private Sub dtgIntAnn_CurrentCellChanged1(ByVal sender As Object, ByVal e As System.EventArgs) Handles dtgIntAnn.CurrentCellChanged
-        On Error GoTo L0
+        On Error GoTo errHandler
         ' Column 1 is the hidden n_progressivo column set up in RefreshListIntAnn.
         m_curr_int_trienn = dtgIntAnn.Item(Me.dtgIntAnn.CurrentRowIndex, 1)
         FillForm()
         ' This runs even when FillForm found no single row, so an empty form can still be edited.
         EnableForm()
         Exit Sub
-L0:
+errHandler:
         ShowErr(Err.Number, "FListIntAnn.dtgIntTrienn_CurrentCellChanged", Err.Description)
     End Sub
 
     Private Sub btnRespProc_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnRespProc.Click
         Dim n_resp_proc As Long
         Dim nome, cognome, cod_fisc As String
-        On Error GoTo L0
+        On Error GoTo errHandler
 
         sel_resp_proc = New FSelRespProc
         sel_resp_proc.ShowDialog(Me)
@@ -500,12 +500,12 @@ L0:
         End If
 
         Exit Sub
-L0:
+errHandler:
         ShowErr(Err.Number, "FListIntAnn.btnRespProc_Click", Err.Description)
     End Sub
 
     Private Sub btnPrint_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnPrint.Click
-        On Error GoTo L0
+        On Error GoTo errHandler
 
         Dim printIntAnn As FPrintIntAnn
 
@@ -513,19 +513,19 @@ L0:
         printIntAnn.ShowDialog(Me)
         printIntAnn.Dispose()
         Exit Sub
-L0:
+errHandler:
         ShowErr(Err.Number, "FListIntAnn.btnPrint_Click ", Err.Description)
     End Sub
 
     Private Sub btnExport_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnExport.Click
-        On Error GoTo L0
+        On Error GoTo errHandler
 
         Dim exportIntAnn As FExportIntAnn
 
         exportIntAnn = New FExportIntAnn
         exportIntAnn.ShowDialog(Me)
         Exit Sub
-L0:
+errHandler:
         ShowErr(Err.Number, "FListIntAnn.btnExport_Click ", Err.Description)
     End Sub
 

@@ -11,7 +11,7 @@ Public Class FQuadroRisorse
     Private Sub FQuadroRisorse_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Any error jumps to the handler, which reports it. Controls already filled keep their new
         ' text, and the rest keep what they had before.
-        On Error GoTo Err_Renamed
+        On Error GoTo Err_
 
         m_CDatalayer = New CDatalayer
         Dim mydataset As DataSet = m_CDatalayer.GetQuadroRisorse(m_curr_pt)
@@ -103,7 +103,7 @@ Public Class FQuadroRisorse
 
 
         'Gestione degli errori
-Err_Renamed:
+Err_:
         ' The routine name passed here identifies where the error came from in the message shown
         ' to the user.
         ShowErr(Err.Number, "FQuadroRisorse.FQuadroRisorse_Load", Err.Description)
@@ -111,7 +111,7 @@ Err_Renamed:
 
 
     Private Sub btnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSave.Click
-        On Error GoTo Err_Renamed
+        On Error GoTo Err_
 
         ' The save runs only when VerifyForm returns True. VerifyForm returns False only through
         ' its error handler.
@@ -161,7 +161,7 @@ Err_Renamed:
         Exit Sub
 
         'Gestione degli errori
-Err_Renamed:
+Err_:
         ShowErr(Err.Number, "FQuadroRisorse.btnSave_Click", Err.Description)
     End Sub
 
@@ -172,7 +172,7 @@ Err_Renamed:
     ''' text rather than being zeroed.
     ''' </summary>
     Private Sub CalcTot1()
-        On Error GoTo Err_Renamed
+        On Error GoTo Err_
 
         If IsANumber(Me.imp_vincolato_1.Text, m_sys_separator) And IsANumber(Me.imp_mutuo_1.Text, m_sys_separator) And IsANumber(Me.imp_capitali_privati_1.Text, m_sys_separator) And IsANumber(Me.imp_trasf_immob_1.Text, m_sys_separator) And IsANumber(Me.imp_stanz_bilancio_1.Text, m_sys_separator) And IsANumber(Me.imp_altro_1.Text, m_sys_separator) Then
             Me.imp_1_totale.Text = GetMoneyForUser(GetMoneyFromStringToDec(Me.imp_vincolato_1.Text, m_sys_separator) + _
@@ -185,7 +185,7 @@ Err_Renamed:
         Exit Sub
 
         'Gestione degli errori
-Err_Renamed:
+Err_:
         ShowErr(Err.Number, "FQuadroRisorse.CalcTot1", Err.Description)
     End Sub
 
@@ -193,7 +193,7 @@ Err_Renamed:
     ''' Same rule as CalcTot1, applied to the six year-two amounts.
     ''' </summary>
     Private Sub CalcTot2()
-        On Error GoTo Err_Renamed
+        On Error GoTo Err_
 
         If IsANumber(Me.imp_vincolato_2.Text, m_sys_separator) And IsANumber(Me.imp_mutuo_2.Text, m_sys_separator) And IsANumber(Me.imp_capitali_privati_2.Text, m_sys_separator) And IsANumber(Me.imp_trasf_immob_2.Text, m_sys_separator) And IsANumber(Me.imp_stanz_bilancio_2.Text, m_sys_separator) And IsANumber(Me.imp_altro_2.Text, m_sys_separator) Then
             Me.imp_2_totale.Text = GetMoneyForUser(GetMoneyFromStringToDec(Me.imp_vincolato_2.Text, m_sys_separator) + _
@@ -206,7 +206,7 @@ Err_Renamed:
         Exit Sub
 
         'Gestione degli errori
-Err_Renamed:
+Err_:
         ShowErr(Err.Number, "FQuadroRisorse.CalcTot2", Err.Description)
     End Sub
 
@@ -214,7 +214,7 @@ Err_Renamed:
     ''' Same rule as CalcTot1, applied to the six year-three amounts.
     ''' </summary>
     Private Sub CalcTot3()
-        On Error GoTo Err_Renamed
+        On Error GoTo Err_
 
         If IsANumber(Me.imp_vincolato_3.Text, m_sys_separator) And IsANumber(Me.imp_mutuo_3.Text, m_sys_separator) And IsANumber(Me.imp_capitali_privati_3.Text, m_sys_separator) And IsANumber(Me.imp_trasf_immob_3.Text, m_sys_separator) And IsANumber(Me.imp_stanz_bilancio_3.Text, m_sys_separator) And IsANumber(Me.imp_altro_3.Text, m_sys_separator) Then
             Me.imp_3_totale.Text = GetMoneyForUser(GetMoneyFromStringToDec(Me.imp_vincolato_3.Text, m_sys_separator) + _
@@ -227,7 +227,7 @@ Err_Renamed:
         Exit Sub
 
         'Gestione degli errori
-Err_Renamed:
+Err_:
         ShowErr(Err.Number, "FQuadroRisorse.CalcTot3", Err.Description)
     End Sub
 
@@ -236,7 +236,7 @@ Err_Renamed:
     ''' three texts is not numeric, the total is left unchanged.
     ''' </summary>
     Private Sub CalcTotImpVincolato()
-        On Error GoTo Err_Renamed
+        On Error GoTo Err_
 
         If IsANumber(Me.imp_vincolato_1.Text, m_sys_separator) And IsANumber(Me.imp_vincolato_2.Text, m_sys_separator) And IsANumber(Me.imp_vincolato_3.Text, m_sys_separator) Then
             Me.imp_vincolato_totale.Text = GetMoneyForUser(GetMoneyFromStringToDec(Me.imp_vincolato_1.Text, m_sys_separator) + _
@@ -246,7 +246,7 @@ Err_Renamed:
         Exit Sub
 
         'Gestione degli errori
-Err_Renamed:
+Err_:
         ShowErr(Err.Number, "FQuadroRisorse.CalcTotImpVincolato", Err.Description)
     End Sub
 
@@ -254,7 +254,7 @@ Err_Renamed:
     ''' Same rule as CalcTotImpVincolato, applied to the loan amounts.
     ''' </summary>
     Private Sub CalcTotImpMutuo()
-        On Error GoTo Err_Renamed
+        On Error GoTo Err_
 
         If IsANumber(Me.imp_mutuo_1.Text, m_sys_separator) And IsANumber(Me.imp_mutuo_2.Text, m_sys_separator) And IsANumber(Me.imp_mutuo_3.Text, m_sys_separator) Then
             Me.imp_mutuo_totale.Text = GetMoneyForUser(GetMoneyFromStringToDec(Me.imp_mutuo_1.Text, m_sys_separator) + _
@@ -264,7 +264,7 @@ Err_Renamed:
         Exit Sub
 
         'Gestione degli errori
-Err_Renamed:
+Err_:
         ShowErr(Err.Number, "FQuadroRisorse.CalcTotImpMutuo", Err.Description)
     End Sub
 
@@ -272,7 +272,7 @@ Err_Renamed:
     ''' Same rule as CalcTotImpVincolato, applied to the budget allocations.
     ''' </summary>
     Private Sub CalcTotImpStanzBilancio()
-        On Error GoTo Err_Renamed
+        On Error GoTo Err_
 
         If IsANumber(Me.imp_stanz_bilancio_1.Text, m_sys_separator) And IsANumber(Me.imp_stanz_bilancio_2.Text, m_sys_separator) And IsANumber(Me.imp_stanz_bilancio_3.Text, m_sys_separator) Then
             Me.imp_stanz_bilancio_totale.Text = GetMoneyForUser(GetMoneyFromStringToDec(Me.imp_stanz_bilancio_1.Text, m_sys_separator) + _
@@ -282,7 +282,7 @@ Err_Renamed:
         Exit Sub
 
         'Gestione degli errori
-Err_Renamed:
+Err_:
         ShowErr(Err.Number, "FQuadroRisorse.CalcTotImpStanzBilancio", Err.Description)
     End Sub
 
@@ -290,7 +290,7 @@ Err_Renamed:
     ''' Same rule as CalcTotImpVincolato, applied to the other sources.
     ''' </summary>
     Private Sub CalcTotImpAltro()
-        On Error GoTo Err_Renamed
+        On Error GoTo Err_
 
         If IsANumber(Me.imp_altro_1.Text, m_sys_separator) And IsANumber(Me.imp_altro_2.Text, m_sys_separator) And IsANumber(Me.imp_altro_3.Text, m_sys_separator) Then
             Me.imp_altro_totale.Text = GetMoneyForUser(GetMoneyFromStringToDec(Me.imp_altro_1.Text, m_sys_separator) + _
@@ -300,7 +300,7 @@ Err_Renamed:
         Exit Sub
 
         'Gestione degli errori
-Err_Renamed:
+Err_:
         ShowErr(Err.Number, "FQuadroRisorse.CalcTotImpAltro", Err.Description)
     End Sub
 
@@ -309,7 +309,7 @@ Err_Renamed:
     ''' and the total of its own year.
     ''' </summary>
     Private Sub imp_vincolato_1_LostFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles imp_vincolato_1.LostFocus
-        On Error GoTo Err_Renamed
+        On Error GoTo Err_
 
         ' An emptied box becomes "0" before it is checked. Clearing a field therefore counts as
         ' zero in both totals instead of raising the alert.
@@ -328,7 +328,7 @@ Err_Renamed:
         Exit Sub
 
         'Gestione degli errori
-Err_Renamed:
+Err_:
         ShowErr(Err.Number, "FQuadroRisorse.imp_vincolato_1_LostFocus", Err.Description)
     End Sub
 
@@ -336,7 +336,7 @@ Err_Renamed:
     ''' Same steps as imp_vincolato_1_LostFocus, updating the earmarked total and year two.
     ''' </summary>
     Private Sub imp_vincolato_2_LostFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles imp_vincolato_2.LostFocus
-        On Error GoTo Err_Renamed
+        On Error GoTo Err_
 
         If Me.imp_vincolato_2.Text = "" Then Me.imp_vincolato_2.Text = "0"
         If IsANumber(Me.imp_vincolato_2.Text, m_sys_separator) = True Then
@@ -349,7 +349,7 @@ Err_Renamed:
         Exit Sub
 
         'Gestione degli errori
-Err_Renamed:
+Err_:
         ShowErr(Err.Number, "FQuadroRisorse.imp_vincolato_2_LostFocus", Err.Description)
     End Sub
 
@@ -357,7 +357,7 @@ Err_Renamed:
     ''' Same steps, updating the earmarked total and year three.
     ''' </summary>
     Private Sub imp_vincolato_3_LostFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles imp_vincolato_3.LostFocus
-        On Error GoTo Err_Renamed
+        On Error GoTo Err_
 
         If Me.imp_vincolato_3.Text = "" Then Me.imp_vincolato_3.Text = "0"
         If IsANumber(Me.imp_vincolato_3.Text, m_sys_separator) = True Then
@@ -370,7 +370,7 @@ Err_Renamed:
         Exit Sub
 
         'Gestione degli errori
-Err_Renamed:
+Err_:
         ShowErr(Err.Number, "FQuadroRisorse.imp_vincolato_3_LostFocus", Err.Description)
     End Sub
 
@@ -378,7 +378,7 @@ Err_Renamed:
     ''' Same steps as imp_vincolato_1_LostFocus, updating the loan total and year one.
     ''' </summary>
     Private Sub imp_mutuo_1_LostFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles imp_mutuo_1.LostFocus
-        On Error GoTo Err_Renamed
+        On Error GoTo Err_
 
         If Me.imp_mutuo_1.Text = "" Then Me.imp_mutuo_1.Text = "0"
         If IsANumber(Me.imp_mutuo_1.Text, m_sys_separator) = True Then
@@ -391,7 +391,7 @@ Err_Renamed:
         Exit Sub
 
         'Gestione degli errori
-Err_Renamed:
+Err_:
         ShowErr(Err.Number, "FQuadroRisorse.imp_mutuo_1_LostFocus", Err.Description)
     End Sub
 
@@ -399,7 +399,7 @@ Err_Renamed:
     ''' Same steps, updating the loan total and year two.
     ''' </summary>
     Private Sub imp_mutuo_2_LostFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles imp_mutuo_2.LostFocus
-        On Error GoTo Err_Renamed
+        On Error GoTo Err_
 
         If Me.imp_mutuo_2.Text = "" Then Me.imp_mutuo_2.Text = "0"
         If IsANumber(Me.imp_mutuo_2.Text, m_sys_separator) = True Then
@@ -412,7 +412,7 @@ Err_Renamed:
         Exit Sub
 
         'Gestione degli errori
-Err_Renamed:
+Err_:
         ShowErr(Err.Number, "FQuadroRisorse.imp_mutuo_2_LostFocus", Err.Description)
     End Sub
 
@@ -420,7 +420,7 @@ Err_Renamed:
     ''' Same steps, updating the loan total and year three.
     ''' </summary>
     Private Sub imp_mutuo_3_LostFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles imp_mutuo_3.LostFocus
-        On Error GoTo Err_Renamed
+        On Error GoTo Err_
 
         If Me.imp_mutuo_3.Text = "" Then Me.imp_mutuo_3.Text = "0"
         If IsANumber(Me.imp_mutuo_3.Text, m_sys_separator) = True Then
@@ -433,7 +433,7 @@ Err_Renamed:
         Exit Sub
 
         'Gestione degli errori
-Err_Renamed:
+Err_:
         ShowErr(Err.Number, "FQuadroRisorse.imp_mutuo_3_LostFocus", Err.Description)
     End Sub
 
@@ -441,7 +441,7 @@ Err_Renamed:
     ''' Same steps, updating the budget allocation total and year one.
     ''' </summary>
     Private Sub imp_stanz_bilancio_1_LostFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles imp_stanz_bilancio_1.LostFocus
-        On Error GoTo Err_Renamed
+        On Error GoTo Err_
 
         If Me.imp_stanz_bilancio_1.Text = "" Then Me.imp_stanz_bilancio_1.Text = "0"
         If IsANumber(Me.imp_stanz_bilancio_1.Text, m_sys_separator) = True Then
@@ -454,7 +454,7 @@ Err_Renamed:
         Exit Sub
 
         'Gestione degli errori
-Err_Renamed:
+Err_:
         ShowErr(Err.Number, "FQuadroRisorse.imp_stanz_bilancio_1_LostFocus", Err.Description)
     End Sub
 
@@ -462,7 +462,7 @@ Err_Renamed:
     ''' Same steps, updating the budget allocation total and year two.
     ''' </summary>
     Private Sub imp_stanz_bilancio_2_LostFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles imp_stanz_bilancio_2.LostFocus
-        On Error GoTo Err_Renamed
+        On Error GoTo Err_
 
         If Me.imp_stanz_bilancio_2.Text = "" Then Me.imp_stanz_bilancio_2.Text = "0"
         If IsANumber(Me.imp_stanz_bilancio_2.Text, m_sys_separator) = True Then
@@ -475,7 +475,7 @@ Err_Renamed:
         Exit Sub
 
         'Gestione degli errori
-Err_Renamed:
+Err_:
         ShowErr(Err.Number, "FQuadroRisorse.imp_stanz_bilancio_2_LostFocus", Err.Description)
     End Sub
 
@@ -483,7 +483,7 @@ Err_Renamed:
     ''' Same steps, updating the budget allocation total and year three.
     ''' </summary>
     Private Sub imp_stanz_bilancio_3_LostFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles imp_stanz_bilancio_3.LostFocus
-        On Error GoTo Err_Renamed
+        On Error GoTo Err_
 
         If Me.imp_stanz_bilancio_3.Text = "" Then Me.imp_stanz_bilancio_3.Text = "0"
         If IsANumber(Me.imp_stanz_bilancio_3.Text, m_sys_separator) = True Then
@@ -496,7 +496,7 @@ Err_Renamed:
         Exit Sub
 
         'Gestione degli errori
-Err_Renamed:
+Err_:
         ShowErr(Err.Number, "FQuadroRisorse.imp_stanz_bilancio_3_LostFocus", Err.Description)
     End Sub
 
@@ -504,7 +504,7 @@ Err_Renamed:
     ''' Same steps, updating the other-sources total and year one.
     ''' </summary>
     Private Sub imp_altro_1_LostFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles imp_altro_1.LostFocus
-        On Error GoTo Err_Renamed
+        On Error GoTo Err_
 
         If Me.imp_altro_1.Text = "" Then Me.imp_altro_1.Text = "0"
         If IsANumber(Me.imp_altro_1.Text, m_sys_separator) = True Then
@@ -517,7 +517,7 @@ Err_Renamed:
         Exit Sub
 
         'Gestione degli errori
-Err_Renamed:
+Err_:
         ShowErr(Err.Number, "FQuadroRisorse.imp_altro_1_LostFocus", Err.Description)
     End Sub
 
@@ -525,7 +525,7 @@ Err_Renamed:
     ''' Same steps, updating the other-sources total and year two.
     ''' </summary>
     Private Sub imp_altro_2_LostFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles imp_altro_2.LostFocus
-        On Error GoTo Err_Renamed
+        On Error GoTo Err_
 
         If Me.imp_altro_2.Text = "" Then Me.imp_altro_2.Text = "0"
         If IsANumber(Me.imp_altro_2.Text, m_sys_separator) = True Then
@@ -538,7 +538,7 @@ Err_Renamed:
         Exit Sub
 
         'Gestione degli errori
-Err_Renamed:
+Err_:
         ShowErr(Err.Number, "FQuadroRisorse.imp_altro_2_LostFocus", Err.Description)
     End Sub
 
@@ -546,7 +546,7 @@ Err_Renamed:
     ''' Same steps, updating the other-sources total and year three.
     ''' </summary>
     Private Sub imp_altro_3_LostFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles imp_altro_3.LostFocus
-        On Error GoTo Err_Renamed
+        On Error GoTo Err_
 
         If Me.imp_altro_3.Text = "" Then Me.imp_altro_3.Text = "0"
         If IsANumber(Me.imp_altro_3.Text, m_sys_separator) = True Then
@@ -559,7 +559,7 @@ Err_Renamed:
         Exit Sub
 
         'Gestione degli errori
-Err_Renamed:
+Err_:
         ShowErr(Err.Number, "FQuadroRisorse.imp_altro_3_LostFocus", Err.Description)
     End Sub
 
@@ -572,19 +572,19 @@ Err_Renamed:
     ''' which stops the save.
     ''' </summary>
     Private Function VerifyForm() As Boolean
-        On Error GoTo Err_Renamed
+        On Error GoTo Err_
 
         VerifyForm = True
         Exit Function
 
         'Gestione degli errori
-Err_Renamed:
+Err_:
         VerifyForm = False
         ShowErr(Err.Number, "FQuadroRisorse.VerifyForm", Err.Description)
     End Function
 
     Private Sub btnReport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnReport.Click
-        On Error GoTo Err_Renamed
+        On Error GoTo Err_
 
         Dim win As New FPrintQuadroRisorse
         ' Opens as a modal dialog owned by this form, so this form takes no input until the dialog
@@ -595,12 +595,12 @@ Err_Renamed:
         Exit Sub
 
         'Gestione degli errori
-Err_Renamed:
+Err_:
         ShowErr(Err.Number, "FQuadroRisorse.btnReport_Click ", Err.Description)
     End Sub
 
     Private Sub btnExport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnExport.Click
-        On Error GoTo Err_Renamed
+        On Error GoTo Err_
 
         Dim win As New FExportQuadroRisorse
         ' Also modal and owned by this form. Edits that have not been saved stay on screen while
@@ -611,7 +611,7 @@ Err_Renamed:
         Exit Sub
 
         'Gestione degli errori
-Err_Renamed:
+Err_:
         ShowErr(Err.Number, "FQuadroRisorse.btnExport_Click ", Err.Description)
     End Sub
 
