@@ -16,18 +16,18 @@ Public Class CDatalayer
 
   'Inizializzazione della connessione
   Public Function InitCnn() As Long
-    Dim m_strDBName As String
+    Dim strDBName As String
 
     On Error GoTo LocalError
 
     ' The Access database is the file with this name beside the executable, opened through the Jet
     ' 4.0 provider.
-    m_strDBName = Application.StartupPath & "\" & DB_NAME
+    strDBName = Application.StartupPath & "\" & DB_NAME
 
     ' A missing file returns -1 without creating m_cnn.
-    If ExistFile(m_strDBName) Then
+    If ExistFile(strDBName) Then
       m_cnn = New OleDbConnection
-      m_cnn.ConnectionString = DB_STRING & m_strDBName
+      m_cnn.ConnectionString = DB_STRING & strDBName
       ' Otherwise the result is TestCnn's: 0 when the file opens, -10 when it does not.
       InitCnn = TestCnn()
     Else

@@ -71,7 +71,7 @@ ErrExit:
     Private Function VerifyXml(ByVal lngPtID As Long, ByVal strXml As String) As Boolean
         On Error GoTo ErrExit
 
-        Dim lngRis As Long
+        Dim lngAnnoPT As Long
         Dim oXd As System.Xml.XmlDocument
         Dim strAnnoXml As String
 
@@ -94,11 +94,11 @@ ErrExit:
         End If
 
         strAnnoXml = oXd.SelectSingleNode("//anno_elenco_annuale").InnerText
-        lngRis = m_objDatalayer.GetAnnoByPTId(lngPtID)
+        lngAnnoPT = m_objDatalayer.GetAnnoByPTId(lngPtID)
 
         ' A year that is not numeric makes CType throw. That reaches ErrExit and is raised, not
         ' returned as False.
-        If lngRis <> CType(strAnnoXml, Long) Then
+        If lngAnnoPT <> CType(strAnnoXml, Long) Then
             VerifyXml = False
             oXd = Nothing
             Exit Function
@@ -216,7 +216,7 @@ ErrExit:
         Dim strDBDecSep As String
         Dim lngIntTId As Long
         Dim lngIntAId As Long
-        Dim xId_rproc As Long
+        Dim lngIdRproc As Long
 
         oXd = New System.Xml.XmlDocument
         oXd.XmlResolver = Nothing
@@ -259,7 +259,7 @@ ErrExit:
                 ' Only the first intervento_annuale is read. The responsible official is saved
                 ' first because its id is a parameter of InsIntAnnuale.
                 If oXn1.SelectNodes("./intervento_annuale").Count > 0 Then
-                    xId_rproc = m_objDatalayer.InsRproc(oXn1.SelectSingleNode("./intervento_annuale/cf_rproc").InnerText, oXn1.SelectSingleNode("./intervento_annuale/nome_rproc").InnerText, oXn1.SelectSingleNode("./intervento_annuale/cognome_rproc").InnerText)
+                    lngIdRproc = m_objDatalayer.InsRproc(oXn1.SelectSingleNode("./intervento_annuale/cf_rproc").InnerText, oXn1.SelectSingleNode("./intervento_annuale/nome_rproc").InnerText, oXn1.SelectSingleNode("./intervento_annuale/cognome_rproc").InnerText)
 
                     lngIntAId = InsIntAnnuale( _
                         lngPTID, _
@@ -273,7 +273,7 @@ ErrExit:
                         oXn1.SelectSingleNode("./intervento_annuale/anno_inizio_lav").InnerText, _
                         oXn1.SelectSingleNode("./intervento_annuale/trim_fine_lav").InnerText, _
                         oXn1.SelectSingleNode("./intervento_annuale/anno_fine_lav").InnerText, _
-                        xId_rproc)
+                        lngIdRproc)
                 End If
 
 

@@ -68,9 +68,9 @@ ErrorHandler:
 
         Dim oXMLDoc As XmlDocument
         Dim strAnnoXML As String
-        Dim lngAnnoMais As Long
-        Dim lngAmm As Long
-        Dim stCodFisc As String
+        Dim lngAnnoPT As Long
+        Dim lngIdEnteAmm As Long
+        Dim strCodFiscAmm As String
 
         VerifyXml = True
 
@@ -98,12 +98,12 @@ ErrorHandler:
 
 
         'Verifico che il codice fiscale dell'ente sia lo stesso di quello del file
-        lngAnnoMais = m_objDatalayer.GetAnnoByPTId(lngPtID)
-        stCodFisc = m_objDatalayer.GetAmmCodFisc(lngAmmID)
-        lngAmm = m_objDatalayer.GetAmmEnteID(lngAmmID)
+        lngAnnoPT = m_objDatalayer.GetAnnoByPTId(lngPtID)
+        strCodFiscAmm = m_objDatalayer.GetAmmCodFisc(lngAmmID)
+        lngIdEnteAmm = m_objDatalayer.GetAmmEnteID(lngAmmID)
 
         'Verifico che l'anno della programmazione sia uguale a quello dell'xml
-        If lngAnnoMais <> CLng(strAnnoXML) Then
+        If lngAnnoPT <> CLng(strAnnoXML) Then
             VerifyXml = False
             oXMLDoc = Nothing
             Exit Function
@@ -111,14 +111,14 @@ ErrorHandler:
 
         ' This is an exact string comparison with no trimming, so extra spaces in the caller's tax
         ' code make the check fail.
-        If stCodFisc <> strAmmCodFisc Then
+        If strCodFiscAmm <> strAmmCodFisc Then
             VerifyXml = False
             oXMLDoc = Nothing
             Exit Function
         End If
 
         ' The administration must belong to the body passed by the caller.
-        If lngAmm <> lngIdEnte Then
+        If lngIdEnteAmm <> lngIdEnte Then
             VerifyXml = False
             oXMLDoc = Nothing
             Exit Function

@@ -58,8 +58,8 @@ ErrorHandler:
     End Sub
 
     ''' <summary>
-    ''' Despite the names, the tax code and body id compared here come from the data layer for
-    ''' lngAmmID, not from the file. Only the year is read from the XML. Returns False on any
+    ''' The tax code and body id compared here come from the data layer for lngAmmID, not from
+    ''' the file. Only the year is read from the XML. Returns False on any
     ''' mismatch and re-raises unexpected errors.
     ''' </summary>
     Private Function VerifyXml(ByVal lngPtID As Long, ByVal strAmmCodFisc As String, ByVal lngIdEnte As Long, ByVal lngAmmID As Long, ByVal strXml As String) As Boolean
@@ -67,8 +67,8 @@ ErrorHandler:
         On Error GoTo ErrorHandler
 
         Dim objXmlDoc As System.Xml.XmlDocument
-        Dim strAnnoXML, strCodFiscXML As String
-        Dim lngIdEnteXML, lngAnnoPT As Long
+        Dim strAnnoXML, strCodFiscAmm As String
+        Dim lngIdEnteAmm, lngAnnoPT As Long
         Dim bRetVal As Boolean
 
         bRetVal = True
@@ -95,8 +95,8 @@ ErrorHandler:
         'verifica coerenza programmazione
         strAnnoXML = objXmlDoc.SelectSingleNode("//anno_elenco_annuale").InnerText
         lngAnnoPT = m_objDatalayer.GetAnnoByPTId(lngPtID)
-        strCodFiscXML = m_objDatalayer.GetAmmCodFisc(lngAmmID)
-        lngIdEnteXML = CLng(m_objDatalayer.GetAmmEnteID(lngAmmID))
+        strCodFiscAmm = m_objDatalayer.GetAmmCodFisc(lngAmmID)
+        lngIdEnteAmm = CLng(m_objDatalayer.GetAmmEnteID(lngAmmID))
 
         ' A non-numeric year makes CLng raise. The handler re-raises it, so the caller reports it
         ' as an error rather than as a mismatch.
@@ -106,13 +106,13 @@ ErrorHandler:
             Return bRetVal
         End If
 
-        If strCodFiscXML <> strAmmCodFisc Then
+        If strCodFiscAmm <> strAmmCodFisc Then
             bRetVal = False
             objXmlDoc = Nothing
             Return bRetVal
         End If
 
-        If lngIdEnteXML <> lngIdEnte Then
+        If lngIdEnteAmm <> lngIdEnte Then
             bRetVal = False
             objXmlDoc = Nothing
             Return bRetVal
@@ -212,7 +212,7 @@ ErrorHandler:
         Dim objXmlDoc As System.Xml.XmlDocument
         Dim objXmlNodeInt As System.Xml.XmlNode
         Dim objXmlNodeBene As System.Xml.XmlNode
-        Dim lngRescodInterv, lngResBene, lngRprocID As Long
+        Dim lngResIntTrienn, lngResBene, lngRprocID As Long
         Dim prBarProgress As System.Windows.Forms.ProgressBar
         Dim lngIntID As Long
         Dim strSepDecimaleSistema As String
@@ -258,7 +258,7 @@ ErrorHandler:
                 lngIntID = 0
                 ' Every child element read here must exist. The numeric fields must convert with
                 ' CLng, or the whole import stops at the first bad work.
-                lngRescodInterv = m_objDatalayer.InsIntTrienn(lngPtID, _
+                lngResIntTrienn = m_objDatalayer.InsIntTrienn(lngPtID, _
                                                               0, _
                                                               lngIntID, _
                                                               objXmlNodeInt.SelectSingleNode("./cod_interv_amm").InnerText, _

@@ -114,24 +114,23 @@ errHandler:
         Dim RsTemp2 As DataSet
         Dim RsTemp3 As DataSet
         Dim nCurrAnno As Long
-        Dim lngTempo As Object() = New Object(1) {}
-        Dim lngTempo2 As Object() = New Object(1) {}
-        Dim lngTempo3 As Object() = New Object(2) {}
+        Dim objPlaceholderRow As Object() = New Object(1) {}
+        Dim objPlaceholderTipoRow As Object() = New Object(2) {}
 
         m_CDatalayer = New CDatalayer
 
-        lngTempo(0) = 0
-        lngTempo(1) = "- seleziona -"
-        lngTempo3(0) = 0
-        lngTempo3(1) = "00"
-        lngTempo3(2) = "- seleziona -"
+        objPlaceholderRow(0) = 0
+        objPlaceholderRow(1) = "- seleziona -"
+        objPlaceholderTipoRow(0) = 0
+        objPlaceholderTipoRow(1) = "00"
+        objPlaceholderTipoRow(2) = "- seleziona -"
 
         'Tipo intervento
         RsTemp3 = m_CDatalayer.GetTipoInterventi()
         ' Rows.Add fills the columns by position, so this array must follow the column order of
         ' the table returned. The "00" code marks "no type chosen"; VerifyForm and EmptyForm rely
         ' on that value.
-        RsTemp3.Tables(0).Rows.Add(lngTempo3)
+        RsTemp3.Tables(0).Rows.Add(objPlaceholderTipoRow)
         tipologia.DataSource = RsTemp3.Tables(0)
         tipologia.DisplayMember = "tipo_intervento"
         tipologia.ValueMember = "cod_intervento"
@@ -141,7 +140,7 @@ errHandler:
         'Categoria intervento
         RsTemp = m_CDatalayer.GetCategorieInterv()
         ' The placeholder row has id 0. VerifyForm only accepts a category greater than 0.
-        RsTemp.Tables(0).Rows.Add(lngTempo)
+        RsTemp.Tables(0).Rows.Add(objPlaceholderRow)
         categoria.DataSource = RsTemp.Tables(0)
         categoria.DisplayMember = "descr_cat_interv"
         categoria.ValueMember = "id_cat_interv"
@@ -162,7 +161,7 @@ errHandler:
         'Tipo cap. priv
         RsTemp2 = m_CDatalayer.GetTipoCapPriv()
         ' The placeholder row has id 0. VerifyForm uses 0 to mean "no type of private capital".
-        RsTemp2.Tables(0).Rows.Add(lngTempo)
+        RsTemp2.Tables(0).Rows.Add(objPlaceholderRow)
         tipologia_cap_priv.DataSource = RsTemp2.Tables(0)
         tipologia_cap_priv.DisplayMember = "nome_tipo_apporto"
         tipologia_cap_priv.ValueMember = "id_tipo_apporto"

@@ -15,18 +15,18 @@ Public Class FOpenPT
     Friend setup_amm As New FSetupAmm
 
     Private Sub FOpenPT_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        On Error GoTo ehBtPrintClick
+        On Error GoTo errHandler
 
         LoadAmministrazioni(True)
 
         Exit Sub
-ehBtPrintClick:
+errHandler:
         ShowErr(Err.Number, "FOpenPT.FOpenPT_Load", Err.Description)
 
     End Sub
 
     Private Sub open_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles open.Click
-        On Error GoTo ehBtPrintClick
+        On Error GoTo errHandler
 
         If n_pt > 0 Then
             ' Column 1 is the hidden pt_id column defined in LoadPT, so this reads the id of the
@@ -41,13 +41,13 @@ ehBtPrintClick:
         End If
 
         Exit Sub
-ehBtPrintClick:
+errHandler:
         ShowErr(Err.Number, "FOpenPT.open_Click", Err.Description)
 
     End Sub
 
     Private Sub rbOpen_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rbOpen.CheckedChanged
-        On Error GoTo ehBtPrintClick
+        On Error GoTo errHandler
 
         If rbOpen.Checked Then
             dtgPT.Enabled = True
@@ -66,13 +66,13 @@ ehBtPrintClick:
         End If
 
         Exit Sub
-ehBtPrintClick:
+errHandler:
         ShowErr(Err.Number, "FOpenPT.rbOpen_CheckedChanged", Err.Description)
 
     End Sub
 
     Private Sub rbNew_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rbNew.CheckedChanged
-        On Error GoTo ehBtPrintClick
+        On Error GoTo errHandler
 
         If rbNew.Checked Then
             lblAnno.Enabled = True
@@ -91,15 +91,15 @@ ehBtPrintClick:
         End If
 
         Exit Sub
-ehBtPrintClick:
+errHandler:
         ShowErr(Err.Number, "FOpenPT.rbNew_CheckedChanged", Err.Description)
 
     End Sub
 
     Private Sub btnCrea_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCrea.Click
-        Dim n_anno As Long
+        Dim lngNewPtId As Long
 
-        On Error GoTo ehBtPrintClick
+        On Error GoTo errHandler
 
         If txtAnno.Text = "" Then
             ShowAlert(OBBL_ANNO_INIZ)
@@ -115,15 +115,15 @@ ehBtPrintClick:
         If m_curr_amm <= 0 Then Exit Sub
 
         m_CDatalayer = New CDatalayer
-        ' This local n_pt holds the CreatePT result code and hides the field of the same name. A
-        ' result of 0 takes n_anno as the current programme, and -2 means the year already exists.
-        Dim n_pt As Long = m_CDatalayer.CreatePT(CLng(txtAnno.Text), m_curr_amm, n_anno)
+        ' A result of 0 takes lngNewPtId as the current programme, and -2 means the year already
+        ' exists.
+        Dim lngRes As Long = m_CDatalayer.CreatePT(CLng(txtAnno.Text), m_curr_amm, lngNewPtId)
         m_CDatalayer = Nothing
 
-        Select Case n_pt
+        Select Case lngRes
             Case 0
                 'tutto ok
-                m_curr_pt = n_anno
+                m_curr_pt = lngNewPtId
                 MsgBox("Programmazione triennale creata con successo!", MsgBoxStyle.Information)
                 Me.Close()
             Case ERR_ALREADY_EXIST_PT
@@ -131,7 +131,7 @@ ehBtPrintClick:
         End Select
 
         Exit Sub
-ehBtPrintClick:
+errHandler:
         ShowErr(Err.Number, "FOpenPT.btnCrea_Click", Err.Description)
 
     End Sub
@@ -266,7 +266,7 @@ ehLoadLista:
     End Sub
 
     Private Sub bt_gest_amm_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bt_gest_amm.Click
-        On Error GoTo ehBtPrintClick
+        On Error GoTo errHandler
 
         setup_amm = New FSetupAmm
         setup_amm.ShowDialog(Me)
@@ -275,13 +275,13 @@ ehLoadLista:
         Call LoadAmministrazioni(False)
 
         Exit Sub
-ehBtPrintClick:
+errHandler:
         ShowErr(Err.Number, "FOpenPT.bt_gest_amm_Click", Err.Description)
 
     End Sub
 
     Private Sub dtgAmm_CurrentCellChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles dtgAmm.CurrentCellChanged
-        On Error GoTo ehBtPrintClick
+        On Error GoTo errHandler
 
         ' Column 2 is the hidden aa_id column, so the selected row's administration becomes
         ' current and its programmes are reloaded.
@@ -291,7 +291,7 @@ ehBtPrintClick:
         Call LoadPT()
 
         Exit Sub
-ehBtPrintClick:
+errHandler:
         ShowErr(Err.Number, "FOpenPT.dtgAmm_CurrentCellChanged", Err.Description)
 
     End Sub

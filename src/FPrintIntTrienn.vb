@@ -43,12 +43,12 @@ err_adapter:
     Friend Function GetHtmlFile(ByVal lngPtId As Long) As String
         On Error GoTo err_adapter
         Dim dstAmm As DataSet
-        Dim id_anno As Long
+        Dim lngAnno As Long
         Dim d As CDatalayer = New CDatalayer()
         Dim strUtente As String
         ' The first year of the programme. The heading prints it and the year two later, e.g. 10
         ' gives "10/12".
-        id_anno = d.GetAnnoByPTId(m_curr_pt)
+        lngAnno = d.GetAnnoByPTId(m_curr_pt)
         Dim nome As String = ""
         Dim cogn As String = ""
         Dim nomeAmm As String = ""
@@ -92,7 +92,7 @@ err_adapter:
             "</head>" + _
             "<body>" + _
             "<div align=""center""><strong><h3>SCHEDA 2: PROGRAMMA TRIENNALE DELLE OPERE PUBBLICHE " _
-            & id_anno & "/" & id_anno + 2 & "<br/>DELL'AMMINISTRAZIONE " & nomeAmm & "<br><br>ARTICOLAZIONE DELLA COPERTURA FINANZIARIA</h3></strong></div>" _
+            & lngAnno & "/" & lngAnno + 2 & "<br/>DELL'AMMINISTRAZIONE " & nomeAmm & "<br><br>ARTICOLAZIONE DELLA COPERTURA FINANZIARIA</h3></strong></div>" _
             & "<font size=""2.0em"">" _
             & GetList(m_curr_pt) _
             & "</font>" _

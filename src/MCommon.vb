@@ -6,7 +6,7 @@ Imports System.Threading.Thread
 Module MCommon
 
     '######### VARIABILI GLOBALI #########
-    Public m_cnn As OLEDB.OLEDBConnection
+    Public m_cnn As OleDb.OleDbConnection
     ''' <summary>
     ''' These stay Nothing until SetSetupValue fills them and hold "" if detection fails; the money
     ''' helpers return "" or 0 for any separator other than "." or ",".
