@@ -42,10 +42,7 @@ ErrExit:
         Return 0
 
 ErrExit:
-        Dim lngRet As Long
-        lngRet = Err.Number
         Err.Raise(-10, "CImport_1_0_7.ImportPt", Err.Description)
-        Return lngRet
     End Function
 
     ''' <summary>
@@ -194,10 +191,7 @@ ErrExit:
         Exit Function
 
 ErrExit:
-        Dim lngRetCode As Long
-        lngRetCode = Err.Number
         Err.Raise(Err.Number, Err.Source, Err.Description)
-        Return lngRetCode
 
     End Function
 
@@ -347,10 +341,7 @@ ErrExit:
         Exit Function
 
 ErrExit:
-        Dim lngRetCode As Long
-        lngRetCode = Err.Number
         Err.Raise(Err.Number, Err.Source, Err.Description)
-        Return lngRetCode
     End Function
 
     Private Function InsIntAnnuale( _
@@ -373,10 +364,7 @@ ErrExit:
         Exit Function
 
 ErrExit:
-        Dim lngRetCode As Long
-        lngRetCode = Err.Number
         Err.Raise(Err.Number, Err.Source, Err.Description)
-        Return lngRetCode
     End Function
 
     Private Function InsBeneImm( _
@@ -404,9 +392,6 @@ ErrExit:
         Exit Function
 
 ErrExit:
-        Dim lngRetCode As Long
-        lngRetCode = Err.Number
         Err.Raise(Err.Number, Err.Source, Err.Description)
-        Return lngRetCode
     End Function
 End Class

@@ -45,9 +45,7 @@ ErrorHandler:
         Exit Function
 
 ErrorHandler:
-        ImportPt = Err.Number
-        ' The caller receives error number -10 with only the original description; the assignment
-        ' above is not returned because Raise leaves the function.
+        ' The caller receives error number -10 with only the original description.
         Err.Raise(-10, "CImport_2_0_1.ImportPt", Err.Description)
     End Function
 
@@ -128,7 +126,6 @@ ErrorHandler:
 
         Exit Function
 ErrorHandler:
-        VerifyXml = False
         Err.Raise(Err.Number, Err.Source, Err.Description)
     End Function
 

@@ -94,9 +94,7 @@ errHandler:
 
         Exit Function
 errHandler:
-        blnRes = False
         Err.Raise(Err.Number, Err.Source, Err.Description)
-        VerifyXml = blnRes
     End Function
 
     ''' <summary>
@@ -232,10 +230,7 @@ errHandler:
 
         Exit Function
 errHandler:
-        Dim nErr As Long = Err.Number
         Err.Raise(Err.Number, Err.Source, Err.Description)
-
-        insModQuadroRisorse = nErr
     End Function
 
     ''' <summary>
@@ -382,10 +377,7 @@ errHandler:
 
         Exit Function
 errHandler:
-        Dim nErr As Long = Err.Number
         Err.Raise(Err.Number, Err.Source, Err.Description)
-
-        insIntTrienn = nErr
     End Function
 
     ''' <summary>
@@ -420,10 +412,7 @@ errHandler:
 
         Exit Function
 errHandler:
-        Dim nErr As Long = Err.Number
         Err.Raise(Err.Number, Err.Source, Err.Description)
-
-        InsIntAnnuale = nErr
     End Function
 
     ''' <summary>
@@ -447,10 +436,7 @@ errHandler:
 
         Exit Function
 errHandler:
-        Dim nErr As Long = Err.Number
         Err.Raise(Err.Number, Err.Source, Err.Description)
-
-        InsBeneImm = nErr
     End Function
 
     ''' <summary>

@@ -122,9 +122,7 @@ ErrorHandler:
         Return bRetVal
 
 ErrorHandler:
-        bRetVal = False
         Err.Raise(Err.Number, Err.Source, Err.Description)
-        Return bRetVal
     End Function
 
     ''' <summary>

@@ -498,9 +498,8 @@ Err_:
         Return strStringa
 
 Err_:
-        Dim strExcp As String = ""
         ShowErr(Err.Number, "MCommon.GetStringForHTML", Err.Description)
-        Return strExcp
+        Return ""
     End Function
 #End Region
 
