@@ -127,7 +127,7 @@ Module MCommon
 
 Err_:
         ' Any conversion failure, an empty string included, surfaces as ERR_NOT_NUMBER.
-        Err.Raise(ERR_NOT_NUMBER, "MCommon.GetMoneyFromStringToDec", DESC_ERR__NOT_NUMBER)
+        Err.Raise(ERR_NOT_NUMBER, "MCommon.GetMoneyFromStringToDec", DESC_ERR_NOT_NUMBER)
 
     End Function
 #End Region

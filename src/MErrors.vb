@@ -36,10 +36,7 @@ Module MErrors
 	''' "not a number".
 	''' </summary>
 	Public Const ERR_NOT_NUMBER As Integer = -9
-	''' <summary>
-	''' The doubled underscore is part of the name; references must spell it so.
-	''' </summary>
-	Public Const DESC_ERR__NOT_NUMBER As String = "Valore non numerico."
+	Public Const DESC_ERR_NOT_NUMBER As String = "Valore non numerico."
 
 	Public Const ERR_OLEDB_DRIVER_NOT_FOUND As Integer = -10
 	Public Const DESC_ERR_OLEDB_DRIVER_NOT_FOUND As String = "ATTENZIONE: OLEDB provider non trovato: impossibile proseguire. Installare MDAC 2.8, scaricabile dal sito www.microsoft.it"
