@@ -177,12 +177,10 @@ ErrorHandler:
 
     Private Sub CloseAllForms()
         On Error GoTo ErrorHandler
-        Dim i As Long
         ' Closing a child removes it from MdiChildren, so the loop always takes index 0 and
         ' re-reads Length on every pass until none remain.
         While MdiChildren.Length > 0
             MdiChildren(0).Close()
-            i = i + 1
         End While
         Exit Sub
 ErrorHandler:
