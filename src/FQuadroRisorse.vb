@@ -319,9 +319,11 @@ Err_:
             ' of these two calls does not matter.
             Call CalcTotImpVincolato()
             Call CalcTot1()
-        Else
+        ElseIf Me.ActiveControl IsNot Me.imp_vincolato_1 Then
             ' On text that does not parse, focus is sent back to the box and neither total is
             ' recalculated. Both totals keep their old values until valid text is entered.
+            ' While the box is still the active control, the focus left it only because a window
+            ' was activated (as when the alert closes): no alert then, or it comes back forever.
             Call ShowAlert(NOT_NUM_IMPORTO)
             Me.imp_vincolato_1.Focus()
         End If
@@ -342,7 +344,7 @@ Err_:
         If IsANumber(Me.imp_vincolato_2.Text, m_sys_separator) = True Then
             Call CalcTotImpVincolato()
             Call CalcTot2()
-        Else
+        ElseIf Me.ActiveControl IsNot Me.imp_vincolato_2 Then
             Call ShowAlert(NOT_NUM_IMPORTO)
             Me.imp_vincolato_2.Focus()
         End If
@@ -363,7 +365,7 @@ Err_:
         If IsANumber(Me.imp_vincolato_3.Text, m_sys_separator) = True Then
             Call CalcTotImpVincolato()
             Call CalcTot3()
-        Else
+        ElseIf Me.ActiveControl IsNot Me.imp_vincolato_3 Then
             Call ShowAlert(NOT_NUM_IMPORTO)
             Me.imp_vincolato_3.Focus()
         End If
@@ -384,7 +386,7 @@ Err_:
         If IsANumber(Me.imp_mutuo_1.Text, m_sys_separator) = True Then
             Call CalcTotImpMutuo()
             Call CalcTot1()
-        Else
+        ElseIf Me.ActiveControl IsNot Me.imp_mutuo_1 Then
             Call ShowAlert(NOT_NUM_IMPORTO)
             Me.imp_mutuo_1.Focus()
         End If
@@ -405,7 +407,7 @@ Err_:
         If IsANumber(Me.imp_mutuo_2.Text, m_sys_separator) = True Then
             Call CalcTotImpMutuo()
             Call CalcTot2()
-        Else
+        ElseIf Me.ActiveControl IsNot Me.imp_mutuo_2 Then
             Call ShowAlert(NOT_NUM_IMPORTO)
             Me.imp_mutuo_2.Focus()
         End If
@@ -426,7 +428,7 @@ Err_:
         If IsANumber(Me.imp_mutuo_3.Text, m_sys_separator) = True Then
             Call CalcTotImpMutuo()
             Call CalcTot3()
-        Else
+        ElseIf Me.ActiveControl IsNot Me.imp_mutuo_3 Then
             Call ShowAlert(NOT_NUM_IMPORTO)
             Me.imp_mutuo_3.Focus()
         End If
@@ -447,7 +449,7 @@ Err_:
         If IsANumber(Me.imp_stanz_bilancio_1.Text, m_sys_separator) = True Then
             Call CalcTotImpStanzBilancio()
             Call CalcTot1()
-        Else
+        ElseIf Me.ActiveControl IsNot Me.imp_stanz_bilancio_1 Then
             Call ShowAlert(NOT_NUM_IMPORTO)
             Me.imp_stanz_bilancio_1.Focus()
         End If
@@ -468,7 +470,7 @@ Err_:
         If IsANumber(Me.imp_stanz_bilancio_2.Text, m_sys_separator) = True Then
             Call CalcTotImpStanzBilancio()
             Call CalcTot2()
-        Else
+        ElseIf Me.ActiveControl IsNot Me.imp_stanz_bilancio_2 Then
             Call ShowAlert(NOT_NUM_IMPORTO)
             Me.imp_stanz_bilancio_2.Focus()
         End If
@@ -489,7 +491,7 @@ Err_:
         If IsANumber(Me.imp_stanz_bilancio_3.Text, m_sys_separator) = True Then
             Call CalcTotImpStanzBilancio()
             Call CalcTot3()
-        Else
+        ElseIf Me.ActiveControl IsNot Me.imp_stanz_bilancio_3 Then
             Call ShowAlert(NOT_NUM_IMPORTO)
             Me.imp_stanz_bilancio_3.Focus()
         End If
@@ -510,7 +512,7 @@ Err_:
         If IsANumber(Me.imp_altro_1.Text, m_sys_separator) = True Then
             Call CalcTotImpAltro()
             Call CalcTot1()
-        Else
+        ElseIf Me.ActiveControl IsNot Me.imp_altro_1 Then
             Call ShowAlert(NOT_NUM_IMPORTO)
             Me.imp_altro_1.Focus()
         End If
@@ -531,7 +533,7 @@ Err_:
         If IsANumber(Me.imp_altro_2.Text, m_sys_separator) = True Then
             Call CalcTotImpAltro()
             Call CalcTot2()
-        Else
+        ElseIf Me.ActiveControl IsNot Me.imp_altro_2 Then
             Call ShowAlert(NOT_NUM_IMPORTO)
             Me.imp_altro_2.Focus()
         End If
@@ -552,7 +554,7 @@ Err_:
         If IsANumber(Me.imp_altro_3.Text, m_sys_separator) = True Then
             Call CalcTotImpAltro()
             Call CalcTot3()
-        Else
+        ElseIf Me.ActiveControl IsNot Me.imp_altro_3 Then
             Call ShowAlert(NOT_NUM_IMPORTO)
             Me.imp_altro_3.Focus()
         End If
