@@ -122,8 +122,16 @@ ErrorHandler:
         On Error GoTo ErrorHandler
 
         CloseAllForms()
+        Dim lngOpenPt As Long = m_curr_pt, lngOpenAmm As Long = m_curr_amm
         open_pt = New FOpenPT()
         open_pt.ShowDialog(Me)
+        ' Each row shown in the chooser made its administration current: closed without Apri or
+        ' Crea, the administration of the programme that stays open is current again. The title,
+        ' already set when this window was enabled again, is set once more.
+        If m_curr_pt = lngOpenPt Then
+            m_curr_amm = lngOpenAmm
+            FMain_GotFocus(Me, EventArgs.Empty)
+        End If
 
         Exit Sub
 ErrorHandler:
