@@ -89,6 +89,9 @@ LocalErr:
 		' Setting the current cell raises CurrentCellChanged, which loads the first record into
 		' the form unless it is already the one being edited.
 		If n_beni_imm > 0 Then
+			' No record is taken as the one being edited, so the first row is loaded even when it is
+			' a bozza, whose table_id 0 is also that of a new entry just saved.
+			m_curr_bene_imm = -1
 			dtgBeniImm.Select(0)
 			dtgBeniImm.CurrentCell = New DataGridCell(0, 1)
 		End If

@@ -47,4 +47,28 @@ Public Class BeniImmTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' After a new property is saved, the list selects its first row, here the bozza of a work
+    ''' with no property, and the form shows that row, not the property just saved.
+    ''' </summary>
+    <Fact>
+    Public Sub AfterSavingANewPropertyTheFormShowsTheFirstRow()
+        Dim objDatalayer As CDatalayer = TestDatabase.Open()
+        Dim lngPtId As Long = TestDatabase.CreatePT(objDatalayer, 2025)
+        TestDatabase.AddIntTrienn(objDatalayer, "2025", "Strada", 100D)
+        Dim lngNProg2 As Long = TestDatabase.AddIntTrienn(objDatalayer, "2026", "Scuola", 200D)
+
+        Using frmBeniImm As New FListBeniImm
+            frmBeniImm.Show()
+            frmBeniImm.btnNew.PerformClick()
+            frmBeniImm.n_prog.SelectedValue = lngNProg2
+            frmBeniImm.txtDescImm.Text = "Box auto via Verdi"
+            frmBeniImm.txtValore.Text = "10000"
+            frmBeniImm.btnMod.PerformClick()
+            Assert.Equal("Box auto via Verdi", objDatalayer.GetPrintedListBeniImm(lngPtId).Tables(0).Rows(0)("desc_immobile"))
+            Assert.Equal("", frmBeniImm.txtDescImm.Text)
+            Assert.Equal("Strada", frmBeniImm.descrizione.Text)
+        End Using
+    End Sub
+
 End Class
